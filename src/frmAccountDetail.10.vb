@@ -110,6 +110,13 @@ Partial Public Class frmAccountDetail
         ' The grid is reloaded so the row shows its new discharge state.
         Call listLoad()
     End Sub
+    ''' <summary>
+    ''' 퇴원 처리: 퇴원예정(it_tedaegi '2', 탭 0)을 퇴원('3', 탭 1)으로 바꾸고 처리자를 남긴다. 취소는 되돌린다.
+    ''' </summary>
+    Private Sub disChargeUpdate(ByVal Chart As String, ByVal Fymd As String, ByVal Jinchal As String, ByVal bsCode As String, ByVal Lymd As String, ByVal Ibymd As String, ByVal Suname As String, ByVal Sex As String, ByVal Age As String, ByVal chargeCancel As Boolean)
+        DpExecute(myCon, "UPDATE it SET it_tedaegi = @tedaegi, it_upcert = @user WHERE it_chart = @chart AND it_ibymd = @ibymd",
+                  New With {.tedaegi = If(chargeCancel, "2", "3"), .user = If(chargeCancel, "", CurrentUser.ID), .chart = Chart, .ibymd = Fymd}, WSREC.DBDir)
+    End Sub
     Private Sub txtsearchSuname_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtsearchChart.KeyDown, txtsearchSuname.KeyDown
         If e.KeyCode = Windows.Forms.Keys.Enter Then
             ' Chart text is sought in column 0 and name text in column 2, matching the header

@@ -408,4 +408,28 @@ Partial Public Class frmAccountDetail
             Next j
         Next i
     End Sub
+    ''' <summary>
+    ''' 계산: 진료분마다 계산한 기록을 0번 요약(외래 일자별 출력이면 1번부터 일자별)에 모아 정렬하고 보여준다.
+    ''' </summary>
+    Private Sub naeyorkStart(ByVal Saup As String, ByVal Weibgu As String, ByVal Chart As String, ByVal Yuhyung As String, ByVal Symd As String, ByVal Eymd As String, ByVal Kwamok As String, ByVal hanCheck As Integer, ByVal dataIndex As String, ByVal coronaIndex As String, ByVal Ibymd As String)
+        Dim acRs() As accountCalculateRecord
+        Dim i As Integer
+        Erase _accountDetailRecords
+        ReDim _accountDetailRecords(0)
+        _accountDetailRecords(0).Initialize()
+        barNaeyork.Value = 0
+        acRs = accountCalculate(Saup, Weibgu, Chart, Yuhyung, Symd, Eymd, Kwamok, hanCheck, dataIndex, coronaIndex, Ibymd)
+        If UBound(acRs) < 1 Then
+            MsgBox("해당 기간에 진료내역이 없습니다.!!", MsgBoxStyle.Information, "가온 정보 (주)")
+            Exit Sub
+        End If
+        For i = 1 To UBound(acRs)
+            detailRecordSetting(acRs(i))
+            barNaeyork.Value = i * 100 \ UBound(acRs)
+        Next
+        For i = 0 To UBound(_accountDetailRecords)
+            detailcodeSort(_accountDetailRecords(i).dclR)
+        Next
+        detailDisplay(_accountDetailRecords(0), _accountDetailRecords(0).dlR.Fymd, _accountDetailRecords(0).dlR.Lymd, hanCheck = 2)
+    End Sub
 End Class

@@ -16,7 +16,21 @@ Namespace FarPoint.Win
     End Enum
 
     Public Class ComplexBorderSide
+        Public ReadOnly Property Style As ComplexBorderSideStyle
+        Public ReadOnly Property Color As Color
         Public Sub New(style As ComplexBorderSideStyle, color As Color)
+            Me.Style = style : Me.Color = color
+        End Sub
+    End Class
+
+    ''' <summary>A cell's four border sides (Nothing = none); stored, not drawn.</summary>
+    Public Class ComplexBorder
+        Public ReadOnly Property Left As ComplexBorderSide
+        Public ReadOnly Property Top As ComplexBorderSide
+        Public ReadOnly Property Right As ComplexBorderSide
+        Public ReadOnly Property Bottom As ComplexBorderSide
+        Public Sub New(left As ComplexBorderSide, top As ComplexBorderSide, right As ComplexBorderSide, bottom As ComplexBorderSide)
+            Me.Left = left : Me.Top = top : Me.Right = right : Me.Bottom = bottom
         End Sub
     End Class
 
@@ -124,6 +138,7 @@ Namespace FarPoint.Win.Spread
         Friend HAlign As CellHorizontalAlignment?
         Friend VAlign As CellVerticalAlignment?
         Friend RowSpan As Integer = 1, ColumnSpan As Integer = 1
+        Friend Border As ComplexBorder
     End Class
 
     Public Class Column
@@ -414,6 +429,15 @@ Namespace FarPoint.Win.Spread
             End Get
             Set(v As CellVerticalAlignment)
                 SetAll(Sub(x) x.VAlign = v)
+            End Set
+        End Property
+
+        Public Property Border As ComplexBorder
+            Get
+                Return D?.Border
+            End Get
+            Set(v As ComplexBorder)
+                SetAll(Sub(x) x.Border = v)
             End Set
         End Property
 

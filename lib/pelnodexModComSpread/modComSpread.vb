@@ -76,9 +76,10 @@ Namespace pelnodexModComSpread
             ctl.BringToFront()
         End Sub
 
-        '// 범위의 고른 쪽 테두리. Spread 대역(stubs)의 셀에는 테두리 속성이 없어 그리지 않는다
+        '// 범위의 셀마다 고른 쪽 테두리 (고르지 않은 쪽은 없앤다)
         Public Sub BorderSet(ByVal sheet As SheetView, ByVal row1 As Integer, ByVal col1 As Integer, ByVal row2 As Integer, ByVal col2 As Integer,
                              ByVal side As ComplexBorderSide, ByVal left As Boolean, ByVal top As Boolean, ByVal right As Boolean, ByVal bottom As Boolean)
+            sheet.Cells(row1, col1, row2, col2).Border = New ComplexBorder(If(left, side, Nothing), If(top, side, Nothing), If(right, side, Nothing), If(bottom, side, Nothing))
         End Sub
 
         '// 내 문서\fileName.xlsx 에 시트마다 한 장씩. colHeader: 컬럼 Label 을 첫 줄에, rowHeader: 행 번호를 첫 칸에,

@@ -618,7 +618,7 @@ Save_Exit:
 
                     End If
 
-                    If TableExist(myCon, supportGu, WSREC.DBDir, chTbl, False) Then
+                    If TableExist(myCon, supportGu, WSREC.DBDir, chTbl) Then
                     End If
 
                     If TableExist(myCon, supportGu, WSREC.DBDir, laTbl, False) Then

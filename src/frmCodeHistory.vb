@@ -690,7 +690,7 @@ UPDATE {0} SET
  WHERE jy_jrauto = {13}
  AND jy_auto = {14}
  AND jy_ymd = '{15}' ",
- jyTbl, jyR.oGu, jyR.oIlto, jyR.oHaesu, jyR.oYongbup, GetStr(jyR.oChamgo, 0), nusrR.ID, jyR.Gu,
+ jiTbl, jyR.oGu, jyR.oIlto, jyR.oHaesu, jyR.oYongbup, GetStr(jyR.oChamgo, 0), nusrR.ID, jyR.Gu,
  jyR.Wecode, jyR.Ilto, jyR.Haesu, jyR.Chongto, jyR.Yongbup, jyR.jrAuto, jyR.Auto, jyR.Ymd)
 
             DpExecute(myCon, strSql, New With {.oyongbup = If(jyR.oYongbup, ""), .wecode = If(jyR.Wecode, ""), .yongbup = If(jyR.Yongbup, "")}, dbName)

@@ -365,6 +365,7 @@ end2:
                 dbName = jinryoDbSeek(clR(i).Saup, hanCheck, clR(i).Kwamok, gubun)
                 lines = New DataTable
                 jyLinesFill(lines, clR(i), dbName, gubun, 0)
+                If dataIndex <> "2" Then trustLinesFill(lines, clR(i))
                 unitAdd(acRs, clR(i), owjR, lines, Left(gubun, 1) = "h", counted)
             Next
         Else
@@ -413,7 +414,8 @@ end2:
             tR.Haesu = CInt(oDr.Item("jy_haesu")) : tR.Chongto = CInt(oDr.Item("jy_chongto")) : tR.hToyak = CDbl(oDr.Item("jy_htoyak"))
             tR.Ymd = Trim(oDr.Item("jy_ymd") & "") : tR.Fymd = tR.Ymd : tR.Lymd = tR.Ymd
             tR.Saup = oclR.Saup : tR.Hanbang = If(hanbang, "Y", "")
-            tR.Key = tR.Saup & "|" & tR.ysCode & "|" & tR.Gu & "|" & tR.Danga & "|" & tR.Haesu & "|" & tR.Hanbang
+            tR.isTrust = lines.Columns.Contains("jy_trust") AndAlso oDr.Item("jy_trust") & "" = "1"
+            tR.Key = tR.Saup & "|" & tR.ysCode & "|" & tR.Gu & "|" & tR.Danga & "|" & tR.Haesu & "|" & tR.Hanbang & If(tR.isTrust, "|T", "")
             If Not linePricing(tR, oclR.Weibgu) Then Continue For
             n += 1
             ReDim Preserve acR.trR(n)
@@ -572,6 +574,19 @@ end2:
                   "AND jy_ymd >= @symd AND jy_ymd <= @eymd AND jy_dc <> '1'" & If(jrAuto > 0, " AND jy_jrauto = @jrauto", "") &
                   " ORDER BY jy_ymd, jy_auto", "@saup", oclR.Saup, "@weibgu", oclR.Weibgu, "@chart", oclR.Chart,
                   "@yuhyung", oclR.Yuhyung, "@symd", oclR.Symd, "@eymd", oclR.Eymd, "@jrauto", jrAuto)
+    End Sub
+    ''' <summary>
+    ''' 입원 진료분의 위탁진료 줄(주 DB trustlist/trusttreatment, 취소 제외)을 jy 줄의 이름으로, jy_trust = '1'.
+    ''' </summary>
+    Private Sub trustLinesFill(lines As DataTable, oclR As calculateListRecord)
+        Dim db As String = "`" & WSREC.DBDir & "`."
+        paramFill(lines, "SELECT tl_ymd jy_ymd, tt_yscode jy_yscode, IFNULL(jk_ycode, '') jy_ycode, '' jy_myung, tt_hcode jy_hcode, tt_hcode jy_mcode, tt_gu jy_gu, " &
+                  "'*' jy_wecode, tt_danga jy_danga, tt_ilto jy_ilto, tt_haesu jy_haesu, tt_chongto jy_chongto, tt_htoyak jy_htoyak, '1' jy_trust " &
+                  "FROM " & db & "trustlist INNER JOIN " & db & "trusttreatment ON tl_auto = tt_tlauto AND tl_ymd = tt_ymd " &
+                  "LEFT JOIN " & db & "jk ON jk_code = tt_yscode AND jk_ymd = (SELECT MAX(jk_ymd) FROM " & db & "jk WHERE jk_code = tt_yscode AND jk_ymd <= tt_ymd) " &
+                  "WHERE tl_saup = @saup AND tl_chart = @chart AND tl_yuhyung = @yuhyung AND tl_ymd >= @symd AND tl_ymd <= @eymd " &
+                  "AND tl_dc <> '1' AND tt_dc <> '1' ORDER BY tl_ymd, tt_dup", "@saup", oclR.Saup, "@chart", oclR.Chart,
+                  "@yuhyung", oclR.Yuhyung, "@symd", oclR.Symd, "@eymd", oclR.Eymd)
     End Sub
     ''' <summary>
     ''' 월 테이블(family & yyyyMM)에서 Symd~Eymd 의 달마다, 있는 테이블만 읽어 oDT 에 덧붙인다.

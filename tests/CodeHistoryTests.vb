@@ -69,12 +69,14 @@ Public Class CodeHistoryTests
         Visits()
         Dim f = Statement("MED1")
         Dim h = History(f, "MED1")
+        Assert.NotSame(h, History(f, "MED1"))
+        Assert.True(h.IsDisposed)
+        h = Application.OpenForms.OfType(Of belteMex.frmCodeHistory).Single()
         With h.sprCode.ActiveSheet
             Assert.Equal(2, .RowCount)
             Assert.Equal("2025-03-12", .Cells(1, 1).Text)
             Assert.Equal("01 김의사", .Cells(1, 2).Text)
         End With
-        h.Close() : f.Close()
     End Sub
 
     <Fact>
@@ -99,7 +101,6 @@ Public Class CodeHistoryTests
         f.cmdStart.PerformClick()
         Pump()
         Assert.Equal("1,800", Amount(f, "MED1", "2025-03-05"))
-        f.Close()
     End Sub
 
     <Fact>
@@ -115,8 +116,111 @@ Public Class CodeHistoryTests
         Assert.Equal({"1", "admin"}, {jy(0), jy(1)})
         Assert.Equal("2", Rows(J, "SELECT jr_etc3 FROM jr202503 WHERE jr_auto = 2").Rows(0)(0))
         f.cmdStart.PerformClick()
-        Pump()
         Assert.Equal(1, Enumerable.Range(0, f.NaeyorkSpread.ActiveSheet.RowCount).Count(Function(r) CStr(f.NaeyorkSpread.ActiveSheet.Cells(r, 0).Value & "") = "MED1"))
-        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub AnInpatientTrustRowIsListedChangedAndRecalculated()
+        Run(MainDb, "INSERT INTO trustlist VALUES (1,'20250310','01','00000001','01','01','0');
+            INSERT INTO trusttreatment (tt_auto, tt_tlauto, tt_ymd, tt_yscode, tt_dup, tt_gu, tt_danga, tt_ilto, tt_chongto, tt_hcode, tt_dc) VALUES (7,1,'20250310','TR1',1,'',1000,1,2,'09','0');
+            INSERT INTO jk VALUES ('TR1','20000101','KTR1');")
+        Dim f = Statement("TR1", True)
+        Assert.Equal("2,000", Amount(f, "TR1"))
+        Assert.Equal("Y", f.NaeyorkSpread.ActiveSheet.Cells(Line(f, "TR1"), f.NaeyorkSpread.ActiveSheet.Columns("위탁진료관리").Index).Text)
+        Dim h = History(f, "TR1")
+        With h.sprCode.ActiveSheet
+            Assert.Equal(1, .RowCount)
+            Assert.Equal("2025-03-10", .Cells(0, 1).Text)
+            .Cells(0, .Columns("일투").Index).Value = 2
+        End With
+        h.cmdSave.PerformClick()
+        Pump()
+        Assert.True(h.IsDisposed)
+        Assert.Equal(2.0, Rows(MainDb, "SELECT tt_ilto FROM trusttreatment WHERE tt_auto = 7").Rows(0)(0))
+        f.cmdStart.PerformClick()
+        Pump()
+        Assert.Equal("4,000", Amount(f, "TR1"))
+        Run(MainDb, "UPDATE trusttreatment SET tt_dc = '1'")
+        Assert.Null(History(f, "TR1"))
+    End Sub
+
+    <Fact>
+    Public Sub WithSetup204InpatientRowsAreListedAndEditedInTheJiTable()
+        modCommon.WSREC.Setup204 = "Y"
+        Dim cols = "(jy_auto, jy_jrauto, jy_saup, jy_weibgu, jy_chart, jy_yuhyung, jy_jinchal, jy_ymd, jy_dc, jy_dup, jy_yscode, jy_myung, jy_hcode, jy_mcode, jy_gu, jy_danga, jy_ilto, jy_haesu, jy_chongto, jy_htoyak)"
+        Run(J, "CREATE TABLE jy202503 LIKE jy_template; CREATE TABLE ji202503 LIKE jy_template;
+            INSERT INTO jy202503 " & cols & " VALUES (1,0,'01','1','00000001','01','01','20250310','0',1,'IB1','입원료','02','01','',500,1,0,1,0);
+            INSERT INTO ji202503 " & cols & " VALUES (1,0,'01','1','00000001','01','01','20250311','0',1,'IB1','입원료','02','01','',500,3,0,1,0);")
+        Dim f = Statement("IB1", True)
+        Dim h = History(f, "IB1")
+        With h.sprCode.ActiveSheet
+            Assert.Equal(1, .RowCount)
+            Assert.Equal("2025-03-11", .Cells(0, 1).Text)
+            .Cells(0, .Columns("일투").Index).Value = 2
+        End With
+        h.cmdSave.PerformClick()
+        Assert.Equal(2.0, Rows(J, "SELECT jy_ilto FROM ji202503").Rows(0)(0))
+        Assert.Equal(1.0, Rows(J, "SELECT jy_ilto FROM jy202503").Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub ARowThePharmacyHasDispensedIsRefused()
+        modCommon.WSREC.Setup22 = "Y" : modCommon.WSREC.YakukYn = True
+        Visits()
+        Run(MainDb, "CREATE TABLE ch202503 LIKE ch_template; INSERT INTO ch202503 (ch_jrauto, ch_jyauto, ch_gubun, ch_ymd, ch_saup, ch_weibgu, ch_chart, ch_yuhyung, ch_jinchal, ch_yscode, ch_dc, ch_chk)
+            VALUES (1,1,'01','20250305','01','2','00000001','01','01','MED1','0','1');")
+        Dim h = History(Statement("MED1"), "MED1")
+        Dim s = h.sprCode.ActiveSheet
+        Answer()
+        CallPrivate(h, "sprCode_CellClick", h.sprCode, New CellClickEventArgs(0, 0, MouseButtons.Left, True))
+        Assert.Equal({False, True}, {CBool(s.Cells(0, 0).Value), CBool(s.Cells(1, 0).Value)})
+        Assert.Equal("1줄 코드 MED1 는  약국 에서 이미 처리된 데이타입니다. " & vbCrLf & "약국에 문의하세요....", Messages.Single())
+        s.Cells(1, 0).Value = False
+        s.SetActiveCell(0, 5)
+        s.Cells(0, 5).Value = 4
+        Answer()
+        CallPrivate(h, "sprCode_EditModeOff", h.sprCode, EventArgs.Empty)
+        Assert.Equal(3.0, s.Cells(0, 5).Value)
+        s.Cells(0, 4).Value = "01"
+        s.Cells(0, 5).Value = 4
+        Answer()
+        h.cmdSave.PerformClick()
+        Assert.Equal({"이미 조제완료된 건입니다. 값을 증가할 수 없습니다.!!", "1번줄은 이미 조제완료된 건입니다. 값을 증가할 수 없습니다.!!"}, Messages.Skip(1))
+        Assert.False(h.IsDisposed)
+        Assert.Equal(3.0, Rows(J, "SELECT jy_ilto FROM jy202503 WHERE jy_auto = 1").Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub ARowReportedToNimsIsLockedAndCannotBeCancelled()
+        Visits()
+        Run(J, "INSERT INTO nimsreport VALUES (1, '20250305');")
+        Dim h = History(Statement("MED1"), "MED1")
+        Dim s = h.sprCode.ActiveSheet
+        Dim click As New CellClickEventArgs(0, 5, MouseButtons.Left, False)
+        CallPrivate(h, "sprCode_CellClick", h.sprCode, click)
+        Assert.True(click.Cancel And s.Rows(0).Locked)
+        s.Cells(0, 0).Value = True
+        Answer()
+        CallPrivate(h, "sprCode_ButtonClicked", h.sprCode, New EditorNotifyEventArgs(0, 0))
+        Assert.Equal("마약류통합관리시스템 투약보고된 데이터입니다. 삭제가 불가능합니다.", Messages.Single())
+        Assert.False(CBool(s.Cells(0, 0).Value))
+        s.Cells(0, 5).Value = 1
+        h.cmdSave.PerformClick()
+        Assert.Equal(3.0, Rows(J, "SELECT jy_ilto FROM jy202503 WHERE jy_auto = 1").Rows(0)(0))
+    End Sub
+
+    <Fact>
+    Public Sub TheGColumnOffersTheTypesCodesAndTheChosenOneIsSaved()
+        Visits()
+        Dim h = History(Statement("MED1"), "MED1")
+        Dim s = h.sprCode.ActiveSheet
+        CallPrivate(h, "sprCode_CellClick", h.sprCode, New CellClickEventArgs(0, 3, MouseButtons.Left, False))
+        Dim g = DirectCast(s.Cells(0, 3).CellType, GrapeCity.Win.Spread.InputMan.CellType.GcComboBoxCellType)
+        Assert.Equal(8, g.Items.Count)
+        s.SetActiveCell(0, 3)
+        CallPrivate(h, "sprCode_DialogKey", h.sprCode, New DialogKeyEventArgs(Keys.D2))
+        Assert.IsType(Of FarPoint.Win.Spread.CellType.TextCellType)(s.Cells(0, 3).CellType)
+        h.cmdSave.PerformClick()
+        Assert.Equal("2", Rows(J, "SELECT jy_gu FROM jy202503 WHERE jy_auto = 1").Rows(0)(0))
     End Sub
 End Class

@@ -47,6 +47,7 @@ Partial Public Class frmAccountDetail
         Dim tmpDt As DataTable
 
 		myYmd = Replace(DateInput.Text, "-", "")
+		sprSeek.ActiveSheet.RowCount = 0
 
         pcF = 0
         spCol = 0
@@ -272,6 +273,7 @@ Partial Public Class frmAccountDetail
         Dim myDetailR As detailListRecord = Nothing, obj As Object = Nothing
 
         myYmd = Replace(DateInput.Text, "-", "")
+        sprSeek.ActiveSheet.RowCount = 0
         nRow = 0
 
         sWeib = If(optIb.Checked, "1", "2")

@@ -247,7 +247,7 @@ Partial Public Class frmAccountDetail
             Yuhyung = Mid(tmpData, 9, 2)
             Yuhyung = yuhyungSelect(Chart, Yuhyung, Ymd)
 
-            Call injukDisplay(VB.Left(tmpData, 8), Mid(tmpData, 9, 2), , , , If(optIb.Checked = True, "1", "2"))
+            Call injukDisplay(Chart, Yuhyung, , , , If(optIb.Checked = True, "1", "2"))
         End If
     End Sub
 

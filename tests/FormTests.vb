@@ -8,6 +8,7 @@ Public Class FormTests
     Implements IDisposable
 
     Private ReadOnly today As String = Format(Now, "yyyyMMdd")
+    Private ReadOnly timers As New List(Of Timer)
 
     ' 홍길동 (inpatient, discharge planned today), 박퇴원 (business 02, discharged today), 이외래 (outpatient, visits 2024-03-04/05, two insurance types).
     Public Sub New()
@@ -30,6 +31,7 @@ Public Class FormTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        timers.ForEach(Sub(t) t.Stop())
         For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.TopLevel).ToList()
             f.Close()
         Next
@@ -61,8 +63,9 @@ Public Class FormTests
 
     ' Answers the next dialogs of type formType (the search dialog or the type picker) from a timer, one row each:
     ' picks that row as a double click would, or -1 closes the dialog as Esc does.
-    Private Shared Sub PickLater(formType As String, ParamArray rows() As Integer)
+    Private Sub PickLater(formType As String, ParamArray rows() As Integer)
         Dim t As New Timer With {.Interval = 100}, done As New List(Of Form)
+        timers.Add(t)
         AddHandler t.Tick, Sub()
                                Dim d = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.GetType().Name = formType AndAlso x.Visible AndAlso Not done.Contains(x))
                                Dim g = d?.Controls.OfType(Of DataGridView).First()

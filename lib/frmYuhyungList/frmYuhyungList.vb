@@ -45,6 +45,7 @@ Public Class frmYuhyungList
         For Each r As DataGridViewRow In grd.Rows
             If Trim(r.Cells(0).Value & "") = Trim(SYuhyung) Then grd.CurrentCell = r.Cells(0)
         Next
+        grd.Focus()
     End Sub
 
     Protected Overrides Function ProcessCmdKey(ByRef msg As Message, keyData As Keys) As Boolean

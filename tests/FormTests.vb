@@ -210,8 +210,7 @@ Public Class FormTests
         Assert.Equal({"00000004", "이외래", "010707-4******", "2", "2024-03-04 ~ 2024-03-05"}, {f.txtChart.Text, f.txtSuname.Text, f.txtJumin.Text, f.txtJinilsu.Text, f.txtGigan.Text})
         Assert.Equal({"33,000", "23,900", "9,100", "20,000"}, {f.txtChong.Text, f.txtBon.Text, f.txtChung.Text, f.txtBigup.Text})
         Assert.Equal("J06", Cell(f.SkSpread.ActiveSheet, 0, "코드"))
-        Dim marks = Enumerable.Range(0, s.RowCount).Select(Function(r) s.Cells(r, 23).Text & s.Cells(r, 0).Text & s.Cells(r, 7).Text).ToArray()
-        Assert.Equal(12, marks.Length)
+        Assert.Equal(12, s.RowCount)
         Assert.Contains("01 진  찰  료", Cell(s, 0, "코드"))
         Assert.Equal({"AA157", "10,000"}, {Cell(s, 1, "코드"), Cell(s, 1, "금액")})
         Assert.Contains("소    계", s.Cells(2, 0).Text)
@@ -245,6 +244,7 @@ Public Class FormTests
                       "시작일자가 1990년 1월 1일 이전입니다.!!", "종료일자가 현재일자이후 2년경과되었습니다.!!", "외래인 경우 양방이나 한방을 선택하여야 합니다.", "해당 기간에 진료내역이 없습니다.!!"}, Messages)
         Assert.Equal("", f.txtChart.Text)
     End Sub
+
     <Fact>
     Public Sub DaysPrintKeepsOneStatementPerVisitDay()
         Dim f = Open()

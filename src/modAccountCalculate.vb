@@ -364,7 +364,7 @@ end2:
                 If oDT.Rows.Count > 0 Then clR(i).Jinchal = Trim(oDT.Rows(0).Item("it_jinchal") & "")
                 dbName = jinryoDbSeek(clR(i).Saup, hanCheck, clR(i).Kwamok, gubun)
                 lines = New DataTable
-                jyLinesFill(lines, clR(i), dbName, gubun, 0)
+                If dataIndex <> "1" Then jyLinesFill(lines, clR(i), dbName, gubun, 0)
                 If dataIndex <> "2" Then trustLinesFill(lines, clR(i))
                 unitAdd(acRs, clR(i), owjR, lines, Left(gubun, 1) = "h", counted)
             Next

@@ -44,10 +44,12 @@ Module Program
         End If
         USERNAME = tUsr.ID
 
+        ' the module writes its barcode images to <app folder>\temp\
+        IO.Directory.CreateDirectory(IO.Path.Combine(Application.StartupPath, "temp"))
         If sChart <> "" Then
             Call New belteMex.clsAccountDetail().ptResultShow(myCon, WSREC, WKSREC, tUsr, sChart)
         Else
-            Call New belteMex.clsAccountDetail().accountDetailLoad(myCon, WSREC, WKSREC, tUsr, tbasePath:=AppDomain.CurrentDomain.BaseDirectory)
+            Call New belteMex.clsAccountDetail().accountDetailLoad(myCon, WSREC, WKSREC, tUsr, tbasePath:=Application.StartupPath)
         End If
 
         ' the message loop ends when no top-level form is left open

@@ -38,14 +38,15 @@ Public Class clsAccountDetailPrint
         ' The image path returns before any printing, so Copies and the printer name have no
         ' effect on it. It runs only when CIcorpName is non-empty.
         If modCommon.BaseListR.실손보험청구.CIcorpName <> "" And prtImg = True Then
-            If Not System.IO.Directory.Exists("C:\Program Files (x86)\Fenvilia\Files") Then
-                System.IO.Directory.CreateDirectory("C:\Program Files (x86)\Fenvilia\Files")
+            Dim sDir$ = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ProgramFilesX86), "Fenvilia", "Files")
+            If Not System.IO.Directory.Exists(sDir) Then
+                System.IO.Directory.CreateDirectory(sDir)
             End If
             Dim bmpList = printType0_Print_ToBmpList()
             For i As Integer = 0 To bmpList.Count - 1
                 ' Each page is saved as FILE_NM, an underscore and a zero-based index, with no
                 ' file extension.
-                bmpList.Item(i).Save(String.Format("C:\Program Files (x86)\Fenvilia\Files\{0}_{1}", FILE_NM, i))
+                bmpList.Item(i).Save(Path.Combine(sDir, String.Format("{0}_{1}", FILE_NM, i)))
             Next
             ' The caller receives the number of saved pages as text through returnStr.
             returnStr = bmpList.Count

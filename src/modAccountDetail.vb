@@ -74,7 +74,7 @@ Module modAccountDetail
         strText = ubcareTypeToText(unR)
 
         If Trim(strText) <> "" Then
-            barcodeCreateInPath(strText, APPPATH & "\temp\", barcodeFile, Page)
+            barcodeCreateInPath(strText, IO.Path.Combine(APPPATH, "temp") & IO.Path.DirectorySeparatorChar, barcodeFile, Page)
         End If
     End Sub
 

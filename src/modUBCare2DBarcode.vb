@@ -9,8 +9,8 @@ Module modUBCare2DBarcode
     ''' </summary>
     Declare Function UB2DBarCodeCreate Lib "UB2DEncoder.dll" (ByVal strData As String) As Integer
     Declare Function UB2DBarCodeCreateInPath Lib "UB2DEncoder.dll" (ByVal strData As String, ByVal strPath As String, ByVal strFilenm As String) As Integer
-    Declare Function UB2DBarCodeCreateLight Lib "UB2DEncoder.dll" (ByVal strData As String) As Integer
-    Declare Function UB2DBarCodeCreateLightInPath Lib "UB2DEncoder.dll" (ByVal strData As String, ByVal strPath As String, ByVal strFilenm As String) As Integer
+    Declare Function UB2DBarCodeCreateLight Lib "UB2DEncoder.dll" (<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal strData As String) As Integer
+    Declare Function UB2DBarCodeCreateLightInPath Lib "UB2DEncoder.dll" (<Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal strData As String, <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal strPath As String, <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal strFilenm As String) As Integer
 
     Declare Function UB2DSetOption Lib "UB2DEncoder.dll" (ByVal optionType As Integer, ByVal value As Integer) As Integer
 

@@ -41,8 +41,11 @@ start_printer() {
     cupsd
     for _ in $(seq 1 20); do lpstat -r 2>/dev/null | grep -q "is running" && break; sleep 1; done
   fi
-  if ! lpstat -p PDF >/dev/null 2>&1; then
-    lpadmin -p PDF -v cups-pdf:/ -E -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null
+  # PostScript goes to CUPS-PDF as it comes: Mono sends landscape pages with orientation-requested=4, and pstops
+  # would turn them once more (the second page on comes out turned and cut).
+  if ! grep -qs '^\*cupsFilter: "application/postscript 0 -"' /etc/cups/ppd/PDF.ppd; then
+    sed 's|^\*% cupsFilter:.*|*cupsFilter: "application/postscript 0 -"|' /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd > /tmp/PDF.ppd
+    lpadmin -p PDF -v cups-pdf:/ -E -P /tmp/PDF.ppd 2>/dev/null
   fi
   lpadmin -d PDF
 }
@@ -57,7 +60,7 @@ build_all() {
   cd "$ROOT"
   dotnet build belteMex.sln -nologo -v q -clp:ErrorsOnly
   for out in example/bin/Debug/net48 tests/bin/Debug/net48; do
-    mkdir -p "$out"
+    mkdir -p "$out/temp"
     gcc -shared -fPIC -O2 -o "$out/libUB2DEncoder.so" stubs/UB2DEncoder/UB2DEncoder.c
   done
 }

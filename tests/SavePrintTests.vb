@@ -72,7 +72,7 @@ Public Class SavePrintTests
         Assert.Equal(auto, Rows(MainDb, "SELECT dl_auto FROM detaillist").Rows.Cast(Of DataRow).Single()(0))
         Assert.Equal(5, Rows(MainDb, "SELECT * FROM detailcodelist").Rows.Count)
 
-        sp.ActiveRowIndex = 0
+        CallPrivate(f.sprSeek, "OnMouseClick", New MouseEventArgs(MouseButtons.Right, 1, 5, 30, 0))
         Answer(DialogResult.Yes)
         f.mnuDetailDelete.PerformClick()
         Assert.Contains("선택한 자료를 삭제하시겠습니까?", Messages)
@@ -144,6 +144,7 @@ Public Class SavePrintTests
         Dim p1 = Text(pdfs(0), "pdftotext -l 1"), p2 = Text(pdfs(0), "pdftotext -f 2")
         Assert.Contains("건강검진 세부내역서", p1)
         Assert.Contains("K120", p1) : Assert.DoesNotContain("K121", p1) : Assert.Contains("K125", p2)
+        Assert.Contains("226,800", p2)
         Dim nums = Rows(MainDb, "SELECT cal_number FROM civilasslist").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToList()
         Assert.Equal(2, nums.Count)
         Dim h1 = Split(Barcode(1), vbCrLf)(0), h2 = Split(Barcode(2), vbCrLf)(0)

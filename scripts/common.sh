@@ -17,10 +17,11 @@ install_missing() {
   [ -d /usr/share/fonts/truetype/nanum ] || need=1
   [ -f /usr/lib/mono/4.5/System.Windows.Forms.dll ] || need=1
   command -v gcc >/dev/null || need=1
+  command -v pdfinfo >/dev/null || need=1
   if [ -n "$need" ]; then
     apt-get update -qq
     DEBIAN_FRONTEND=noninteractive apt-get install -y -qq mono-devel libmono-system-windows-forms4.0-cil \
-      xvfb xauth mariadb-server cups printer-driver-cups-pdf fonts-nanum gcc >/dev/null
+      xvfb xauth mariadb-server cups printer-driver-cups-pdf fonts-nanum gcc poppler-utils >/dev/null
   fi
 }
 

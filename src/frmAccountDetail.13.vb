@@ -66,7 +66,7 @@ Partial Public Class frmAccountDetail
             .lineText = Join({.Index, .bonKumak, .chungKumak, .allKumak, .selectKumak, .bigupkumak, .sangKumak}, "|")
         End With
         With r.Pay
-            .Index = "P" : .chongKumak = d.allChongKumak : .bonKumak = d.bonKumak + d.allKumak + d.bigupKumak
+            .Index = "P" : .chongKumak = d.ChongKumak + d.allKumak + d.bigupKumak : .bonKumak = d.bonKumak + d.allKumak + d.bigupKumak
             .lineText = Join({.Index, .chongKumak, .bonKumak}, "|")
         End With
         With r.Further
@@ -85,7 +85,11 @@ Partial Public Class frmAccountDetail
         Dim r As ubcareYongsuRecord = yongsuRecordSetting(_accountDetailRecords(0))
         Dim dPrt As New cspDrawPrint.clsDrawPrint
         Dim y As Integer = 17, i As Integer, k As Integer
-        Dim rows() As String
+        Dim rows() As String, v(5)() As String
+        '// v(k): 금액 k 의 기본, 선택, 추가 항목을 이름 순서로
+        For k = 1 To 5
+            v(k) = Split(r.BasicRows(k).lineText, "|").Skip(1).Concat(Split(r.SelectRows(k).lineText, "|").Skip(1)).Concat(Split(r.AddRows(k).lineText, "|").Skip(1)).ToArray()
+        Next
         dPrt.Set_Position(e, 70, 84, 0F, 0F)
         dPrt.Font("돋움", 16, FontStyle.Bold)
         dPrt.myCelText_ForVB("진료비 계산서·영수증", 2, 6, 0, 70)
@@ -108,8 +112,7 @@ Partial Public Class frmAccountDetail
             If yongsuNames(i) = "" Then Continue For
             dPrt.myCelText_ForVB(yongsuNames(i), y, y + 2, 0, 20, "L")
             For k = 1 To 5
-                rows = Split(If(i < 16, r.BasicRows(k).lineText, If(i < 23, r.SelectRows(k).lineText, r.AddRows(k).lineText)), "|")
-                dPrt.myCelText_ForVB(Format(Val(rows(If(i < 16, i, If(i < 23, i - 16, i - 23)) + 1)), "#,###"), y, y + 2, 10 + k * 10, 20 + k * 10, "R")
+                dPrt.myCelText_ForVB(Format(Val(v(k)(i)), "#,###"), y, y + 2, 10 + k * 10, 20 + k * 10, "R")
             Next
             y += 2
         Next
@@ -127,12 +130,14 @@ Partial Public Class frmAccountDetail
 
         If UCase(WSREC.Setup169) = "Y" And Trim(WSREC.Setup170) = "1" Then
             Dim sFile As String = ""
-            Dim sText As String = Join({r.Header.lineText, r.Customer.lineText}, vbCrLf)
-            For k = 1 To 5
-                sText &= vbCrLf & r.BasicRows(k).lineText & vbCrLf & r.SelectRows(k).lineText & vbCrLf & r.AddRows(k).lineText
+            Dim sLines As New List(Of String) From {r.Header.lineText, r.Customer.lineText}
+            For Each oRows As Object In {r.BasicRows, r.SelectRows, r.AddRows}
+                For k = 1 To 5
+                    sLines.Add(oRows(k).lineText)
+                Next
             Next
-            sText &= vbCrLf & Join({r.Total.lineText, r.Pay.lineText, r.Further.lineText, r.Hospital.lineText}, vbCrLf)
-            If barcodeCreateInPath(sText, IO.Path.Combine(APPPATH, "temp") & IO.Path.DirectorySeparatorChar, sFile, 0) Then
+            sLines.AddRange({r.Total.lineText, r.Pay.lineText, r.Further.lineText, r.Hospital.lineText})
+            If barcodeCreateInPath(Join(sLines.ToArray(), vbCrLf), IO.Path.Combine(APPPATH, "temp") & IO.Path.DirectorySeparatorChar, sFile, 0) Then
                 dPrt.myDrawPic(fileToImage(sFile), 58, 0, 70, 7)
                 dPrt.myCelText_ForVB("바코드일련번호 : " & r.Header.Number, 0, 2, 0, 30, "L")
             End If

@@ -285,6 +285,7 @@ Partial Public Class frmAccountDetail
             npRec.Weibgu = Trim(.dlR.Weibgu)
             npRec.Chart = Trim(.dlR.Chart)
             npRec.Yuhyung = Trim(.dlR.Yuhyung)
+            npRec.Jinchal = Trim(.dlR.Jinchal)
             npRec.Symd = Trim(.dlR.Fymd)
             npRec.Eymd = Trim(.dlR.Lymd)
             npRec.Suname = Trim(.dlR.Suname)

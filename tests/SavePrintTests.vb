@@ -98,7 +98,7 @@ Public Class SavePrintTests
         Assert.Equal(2, Tool("pdfimages", "-list """ & pdf & """").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Length - 2)
         Assert.Contains("C|" & Chart & "|이외래|20240105|20240115", Barcode(1))
         Dim cal = Rows(MainDb, "SELECT * FROM civilasslist")
-        Assert.Equal(Chart, cal.Rows(0)("cal_chart"))
+        Assert.Equal({Chart, "01"}, {cal.Rows(0)("cal_chart"), cal.Rows(0)("cal_jinchal")})
         Assert.Equal(1, Rows(MainDb, "SELECT * FROM programlog WHERE prg_kind = 'PRINT' AND prg_chart = '" & Chart & "'").Rows.Count)
         Assert.Equal(0, Rows(MainDb, "SELECT * FROM detaillist").Rows.Count)
         Assert.Equal("", f.txtChart.Text)

@@ -61,7 +61,7 @@ build_all() {
   cd "$ROOT"
   dotnet build belteMex.sln -nologo -v q -clp:ErrorsOnly
   for out in example/bin/Debug/net48 tests/bin/Debug/net48; do
-    mkdir -p "$out/temp"
+    mkdir -p "$out"
     gcc -shared -fPIC -O2 -o "$out/libUB2DEncoder.so" stubs/UB2DEncoder/UB2DEncoder.c
   done
 }

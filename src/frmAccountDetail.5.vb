@@ -287,7 +287,6 @@ Partial Public Class frmAccountDetail
 
         rs = modCommon.My_SELECT(modCommon.myCon, SelectSql, modCommon.WSREC.DBDir)
         If rs.Rows.Count = 0 Then
-            sprSeek.ActiveSheet.RowCount = 0
             rs.Dispose()
             rs = Nothing
             Exit Sub

@@ -1,7 +1,6 @@
 ' Stand-in for the DevComponents DotNetBar control suite (DevComponents.DotNetBar, DevComponents.DotNetBar.Controls,
 ' DevComponents.Editors.DateTimeAdv): each control is the nearest Windows Forms control; designer-only appearance
 ' properties are stored and otherwise ignored.
-Imports System.ComponentModel
 
 Namespace DevComponents.DotNetBar
 

@@ -1,7 +1,6 @@
 ' Stand-in for FarPoint Spread for Windows Forms (FarPoint.Win, FarPoint.Win.Spread): the sheet model. A SheetView
 ' holds rows, columns and cells and works without a window; the FpSpread control (SpreadControl.vb) shows it.
 ' Designer-only style settings are stored and otherwise ignored.
-Imports System.ComponentModel
 Imports FarPoint.Win.Spread.CellType
 
 Namespace FarPoint.Win

@@ -1,7 +1,6 @@
 ' Stand-in for the FarPoint Spread control (FarPoint.Win.Spread.FpSpread): a custom-drawn grid that shows the active
 ' sheet, edits a cell in a TextBox (text, number) or ComboBox (GcComboBoxCellType), toggles check-box cells, and
 ' raises the Spread events from the mouse and keyboard actions that cause them.
-Imports System.ComponentModel
 Imports FarPoint.Win.Spread.CellType
 Imports GrapeCity.Win.Spread.InputMan.CellType
 

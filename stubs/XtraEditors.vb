@@ -1,6 +1,5 @@
 ' Stand-in for DevExpress XtraEditors (DevExpress.XtraEditors): panel, label and button built on the Windows Forms
 ' controls; the designer-only Appearance and ImageOptions settings are stored and otherwise ignored.
-Imports System.ComponentModel
 
 Namespace DevExpress.XtraEditors
 

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports FarPoint.Win.Spread
 Imports pelnodexModCommon
 Imports belteMex

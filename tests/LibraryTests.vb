@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports FarPoint.Win
 Imports FarPoint.Win.Spread
 Imports pelnodexModCommon

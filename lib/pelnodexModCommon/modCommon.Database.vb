@@ -1,4 +1,3 @@
-Imports System.Text.RegularExpressions
 Imports Dapper
 Imports MySql.Data.MySqlClient
 

@@ -1,5 +1,3 @@
-Imports System.IO
-Imports System.Reflection
 Imports pelnodexVarSetup.clsVarSetup
 
 Namespace pelnodexModCommon

@@ -86,10 +86,8 @@ Public Class CalculateTests
 
     <Fact>
     Public Sub CalculateButtonShowsTotalRowsThatDifferOnlyByRounding()
-        Call New belteMex.clsAccountDetail().accountDetailLoad(modCommon.myCon, modCommon.WSREC, modCommon.WKSREC, User())
-        Dim f = Application.OpenForms.OfType(Of belteMex.frmAccountDetail).Single()
+        Dim f = OpenForm()
         Try
-            Pump()
             f.optIb.Checked = True
             f.txtSChart.Text = "00000001"
             f.txtSYuhyung.Text = "01"

@@ -19,9 +19,7 @@ Public Class CodeHistoryTests
 
     ' Opens the statement, computes it for chart 00000001 over March 2025 and double-clicks the line of code.
     Private Function Statement(code As String, Optional inpatient As Boolean = False) As belteMex.frmAccountDetail
-        Call New belteMex.clsAccountDetail().accountDetailLoad(modCommon.myCon, modCommon.WSREC, modCommon.WKSREC, User())
-        Dim f = Application.OpenForms.OfType(Of belteMex.frmAccountDetail).Single()
-        Pump()
+        Dim f = OpenForm()
         If inpatient Then f.optIb.Checked = True Else f.optWe.Checked = True : f.optYangbang.Checked = True
         f.txtSChart.Text = "00000001"
         f.txtSYuhyung.Text = "01"

@@ -37,12 +37,6 @@ Public Class FormTests
         Pump()
     End Sub
 
-    Private Function Open() As frmAccountDetail
-        Call New clsAccountDetail().accountDetailLoad(modCommon.myCon, modCommon.WSREC, modCommon.WKSREC, User())
-        Pump()
-        Return Application.OpenForms.OfType(Of frmAccountDetail).Single()
-    End Function
-
     Private Shared Function Cell(sheet As SheetView, row As Integer, tag As String) As String
         Return sheet.Cells(row, sheet.Columns(tag).Index).Text
     End Function
@@ -86,7 +80,7 @@ Public Class FormTests
         Assert.Contains("[진료내역출력] 사용 권한이 없습니다.", Messages)
         Assert.Empty(Application.OpenForms.OfType(Of frmAccountDetail))
         Run(MainDb, "INSERT INTO userauth VALUES ('admin','진료내역출력',1)")
-        Dim f = Open()
+        Dim f = OpenForm()
         Assert.Equal({"01 사업자", "02 사업자"}, f.cmbSaup.Items.Cast(Of Object).Select(Function(o) o.ToString()))
         Assert.Equal("홍길동", Cell(f.sprSeek.ActiveSheet, 0, "수진자명"))
         Dim log = Rows(MainDb, "SELECT ll_id, ll_program, ll_outdate FROM loginlog").Rows
@@ -107,7 +101,7 @@ Public Class FormTests
     <Fact>
     Public Sub ListTabsShowTheirRowsAndListReloadsForTheDate()
         Run(MainDb, "INSERT INTO detaillist (dl_auto, dl_saup, dl_weibgu, dl_chart, dl_yuhyung, dl_ymd, dl_fymd, dl_lymd, dl_suname, dl_dc, dl_indate) VALUES (1,'01','1','00000001','01','20240305','20240301','20240305','홍길동','0','20240305090000')")
-        Dim f = Open()
+        Dim f = OpenForm()
         f.stabList.SelectedTabIndex = 1
         Assert.Equal("박퇴원", Cell(f.sprSeek.ActiveSheet, 0, "수진자명"))
         f.DateInput.Value = #2024-03-05#
@@ -124,7 +118,7 @@ Public Class FormTests
 
     <Fact>
     Public Sub EnterOnAChartLooksUpTheRegistrationOrTheAdmission()
-        Dim f = Open()
+        Dim f = OpenForm()
         f.optWe.Checked = True
         f.StartDatePicker.Value = #2024-03-04#
         PickLater("frmYuhyungList", 1)
@@ -141,7 +135,7 @@ Public Class FormTests
 
     <Fact>
     Public Sub SearchDialogAndPickerFillTheSearchPanel()
-        Dim f = Open()
+        Dim f = OpenForm()
         f.optWe.Checked = True
         f.StartDatePicker.Value = #2024-03-04#
         PickLater("frmSeek", 0)
@@ -160,7 +154,7 @@ Public Class FormTests
     Public Sub DoubleClickOnAListRowLoadsItIntoTheSearchPanel()
         Run(MainDb, "INSERT INTO detaillist (dl_auto, dl_saup, dl_weibgu, dl_chart, dl_yuhyung, dl_ymd, dl_fymd, dl_lymd, dl_suname, dl_dc) VALUES (1,'01','1','00000003','01','" & today & "','20240302','20240310','박퇴원','0');
             INSERT INTO detailitemlist (dil_dlauto, dil_ilsu) VALUES (1, 1);")
-        Dim f = Open()
+        Dim f = OpenForm()
         Mouse(f.sprSeek, "OnMouseDoubleClick", 0, 0)
         Assert.Equal({"00000001", "01", "2024-03-01"}, {f.txtSChart.Text, f.txtSYuhyung.Text, f.StartDatePicker.Text})
         f.stabList.SelectedTabIndex = 3
@@ -170,7 +164,7 @@ Public Class FormTests
 
     <Fact>
     Public Sub LookupsSayWhenNothingIsRegistered()
-        Dim f = Open()
+        Dim f = OpenForm()
         f.optWe.Checked = True
         f.StartDatePicker.Value = #2022-01-01#
         Answer(DialogResult.OK, DialogResult.OK)
@@ -185,7 +179,7 @@ Public Class FormTests
     Public Sub InpatientSearchFallsBackToAllAdmissionsAndStartsAtTheCoveragePeriod()
         modCommon.BaseListR.영수증기간.사용 = True
         Run(MainDb, "INSERT INTO ich (ch_chart, ch_ibymd, ch_saup, ch_yuhyung, ch_startymd, ch_jabo) VALUES ('00000003','20240302','02','01','20240310','0')")
-        Dim f = Open()
+        Dim f = OpenForm()
         PickLater("frmSeek", -1, 0)
         f.cmdInjuk.PerformClick()
         Pump()
@@ -204,7 +198,7 @@ Public Class FormTests
 
     <Fact>
     Public Sub CalculateShowsTheStatement()
-        Dim f = Open()
+        Dim f = OpenForm()
         Dim s = Calculate(f)
         Assert.Equal({"00000004", "이외래", "010707-4******", "2", "2024-03-04 ~ 2024-03-05"}, {f.txtChart.Text, f.txtSuname.Text, f.txtJumin.Text, f.txtJinilsu.Text, f.txtGigan.Text})
         Assert.Equal({"33,000", "23,900", "9,100", "20,000"}, {f.txtChong.Text, f.txtBon.Text, f.txtChung.Text, f.txtBigup.Text})
@@ -219,7 +213,7 @@ Public Class FormTests
 
     <Fact>
     Public Sub CalculateRefusesWrongInput()
-        Dim f = Open()
+        Dim f = OpenForm()
         Dim cases As New List(Of Action) From {
             Sub() f.cmbSaup.SelectedIndex = -1,
             Sub() f.txtSChart.Text = "",
@@ -246,7 +240,7 @@ Public Class FormTests
 
     <Fact>
     Public Sub DaysPrintKeepsOneStatementPerVisitDay()
-        Dim f = Open()
+        Dim f = OpenForm()
         Calculate(f, True)
         f.cmdSave.PerformClick()
         Pump()
@@ -265,7 +259,7 @@ Public Class FormTests
             INSERT INTO wardntpr VALUES ('00000001','20240305','0900','','');
             INSERT INTO wardacting VALUES ('00000001','20240305','01','0900','',''), ('00000001','20240305','02','0900','','');
             INSERT INTO fd (fd_chart, fd_ymd, fd_saup) VALUES ('00000001','20240305','01');")
-        Dim f = Open()
+        Dim f = OpenForm()
         f.stabNaeyork.SelectedTabIndex = 4
         Assert.Equal(0, f.stabNaeyork.SelectedTabIndex)
         f.txtSChart.Text = "1"
@@ -285,7 +279,7 @@ Public Class FormTests
 
     <Fact>
     Public Sub DischargeMovesTheRowToTheDischargedListAndCancelMovesItBack()
-        Dim f = Open()
+        Dim f = OpenForm()
         Mouse(f.sprSeek, "OnMouseClick", 0, 0, MouseButtons.Right)
         MenuClick(f, "퇴원처리")
         Assert.Equal(0, f.sprSeek.ActiveSheet.RowCount)
@@ -301,12 +295,12 @@ Public Class FormTests
     <Fact>
     Public Sub ViewerButtonNeedsSetup153AndThePermissionAndOpensTheViewer()
         modCommon.WSREC.Setup153 = "Y"
-        Dim f = Open()
+        Dim f = OpenForm()
         Assert.False(f.btnViewer.Visible)
         f.Close()
         Pump()
         Run(MainDb, "INSERT INTO userauth VALUES ('admin','의무기록출력',1)")
-        f = Open()
+        f = OpenForm()
         Assert.True(f.btnViewer.Visible)
         Calculate(f)
         f.btnViewer.PerformClick()
@@ -316,7 +310,7 @@ Public Class FormTests
     <Fact>
     Public Sub OptionTogglesAndTheSaved양한방Default()
         modCommon.WSREC.HanbangYn = True
-        Dim f = Open()
+        Dim f = OpenForm()
         f.optWe.Checked = True
         Assert.Equal({True, True}, {f.chkDaysPrint.Visible, f.optYangbang.Checked})
         f.optIb.Checked = True
@@ -326,7 +320,7 @@ Public Class FormTests
         f.cmbSetup.SelectedIndex = 2
         f.Close()
         Pump()
-        f = Open()
+        f = OpenForm()
         Dim saved = f.optHanbang.Checked
         f.cmbSetup.SelectedIndex = 0
         Assert.True(saved)
@@ -336,7 +330,7 @@ Public Class FormTests
     Public Sub HeaderClickSortsAndItsSearchBoxesSeek()
         Run(MainDb, "INSERT INTO it (it_chart, it_ibymd, it_etc17, it_tedaegi, it_suname, it_bscode) VALUES ('00000005','20240303','" & today & "','2','김환자','003010101');
             INSERT INTO ich (ch_chart, ch_ibymd, ch_saup, ch_yuhyung, ch_startymd, ch_jabo) VALUES ('00000005','20240303','01','01','20240303','0');")
-        Dim f = Open()
+        Dim f = OpenForm()
         Mouse(f.sprSeek, "OnMouseClick", -1, 2)
         Assert.Equal({"김환자", "홍길동"}, {Cell(f.sprSeek.ActiveSheet, 0, "수진자명"), Cell(f.sprSeek.ActiveSheet, 1, "수진자명")})
         Mouse(f.sprSeek, "OnMouseClick", -1, 0, MouseButtons.Right)
@@ -350,7 +344,7 @@ Public Class FormTests
 
     <Fact>
     Public Sub CancelClearsTheStatementAndTheSearchPanel()
-        Dim f = Open()
+        Dim f = OpenForm()
         Calculate(f)
         f.cmdCancel.PerformClick()
         Assert.Equal({"", "", "", Format(Now, "yyyy-MM-dd")}, {f.txtChart.Text, f.txtSChart.Text, f.txtSYuhyung.Text, f.StartDatePicker.Text})
@@ -359,7 +353,7 @@ Public Class FormTests
 
     <Fact>
     Public Sub ExitClosesTheFormAndStampsTheLogout()
-        Open().cmdExit.PerformClick()
+        OpenForm().cmdExit.PerformClick()
         Pump()
         Assert.Empty(Application.OpenForms.OfType(Of frmAccountDetail))
         Assert.Matches("^\d{14}$", CStr(Rows(MainDb, "SELECT ll_outdate FROM loginlog").Rows(0)(0)))

@@ -21,10 +21,8 @@ Public Class LibraryTests
     <Fact>
     Public Sub SavedStatementReadsBackFieldForField()
         CalculateTests.StatementRows()
-        Call New belteMex.clsAccountDetail().accountDetailLoad(modCommon.myCon, modCommon.WSREC, modCommon.WKSREC, User())
-        Dim f = Application.OpenForms.OfType(Of belteMex.frmAccountDetail).Single()
+        Dim f = OpenForm()
         Try
-            Pump()
             f.optIb.Checked = True
             f.txtSChart.Text = "00000001"
             f.txtSYuhyung.Text = "01"

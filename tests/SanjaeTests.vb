@@ -30,8 +30,7 @@ Public Class SanjaeTests
             (1,'01','2','00000001','05','01','20240105','0','ALL3','KALL3','전액본인','17','01','3',2000,1,0,1),
             (1,'01','2','00000001','05','01','20240105','0','BI1','KBI1','비급여 1','18','01','1',30000,1,0,1),
             (2,'01','2','00000001','05','01','20240106','0','MED22','KMED22','내복약','03','22','',500,1,0,3);")
-        Call New belteMex.clsAccountDetail().accountDetailLoad(modCommon.myCon, modCommon.WSREC, modCommon.WKSREC, User())
-        Return Application.OpenForms.OfType(Of belteMex.frmAccountDetail).Single()
+        Return OpenForm()
     End Function
 
     ' 계산 of the outpatient statement of one day.

@@ -30,9 +30,7 @@ Public Class SavePrintTests
 
     ' Opens the form as the host does and runs 계산 for the outpatient over January 2024.
     Private Sub Calculate(Optional daily As Boolean = False)
-        Call New belteMex.clsAccountDetail().accountDetailLoad(modCommon.myCon, modCommon.WSREC, modCommon.WKSREC, User(), tbasePath:=modCommon.APPPATH)
-        f = Application.OpenForms.OfType(Of belteMex.frmAccountDetail).Single()
-        Pump()
+        f = OpenForm()
         f.optWe.Checked = True
         f.chkDaysPrint.Checked = daily
         f.txtSChart.Text = Chart

@@ -85,6 +85,13 @@ Public Module TestHost
         Next
     End Sub
 
+    ' Opens the statement form as the host does.
+    Public Function OpenForm() As belteMex.frmAccountDetail
+        Call New belteMex.clsAccountDetail().accountDetailLoad(modCommon.myCon, modCommon.WSREC, modCommon.WKSREC, User(), tbasePath:=modCommon.APPPATH)
+        Pump()
+        Return Application.OpenForms.OfType(Of belteMex.frmAccountDetail).Single()
+    End Function
+
     ' Calls a form's private member (an event handler the grid or menu would raise).
     Public Function CallPrivate(target As Object, name As String, ParamArray args() As Object) As Object
         Return target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(target, args)

@@ -49,6 +49,7 @@ start_printer() {
     lpadmin -p PDF -v cups-pdf:/ -E -P /tmp/PDF.ppd 2>/dev/null
   fi
   lpadmin -d PDF
+  mkdir -p "$HOME/PDF"  # where CUPS-PDF writes (Out ${HOME}/PDF); it makes the folder only with its first file
 }
 
 # make_db NAME: creates database NAME from db/schema.sql (dropping it first when asked)

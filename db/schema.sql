@@ -158,7 +158,8 @@ CREATE TABLE IF NOT EXISTS md (
 ) DEFAULT CHARSET=utf8mb4;
 
 CREATE TABLE IF NOT EXISTS hmd (
-  md_jyauto BIGINT, md_chart VARCHAR(8), md_ymd VARCHAR(8), md_yscode VARCHAR(20), md_ilto DOUBLE, md_haesu INT, KEY (md_jyauto)
+  md_jyauto BIGINT, md_chart VARCHAR(8), md_ymd VARCHAR(8), md_yscode VARCHAR(20), md_ilto DOUBLE, md_haesu INT,
+  md_dc VARCHAR(1), md_saup VARCHAR(2), KEY (md_jyauto)
 ) DEFAULT CHARSET=utf8mb4;
 
 CREATE TABLE IF NOT EXISTS ptlist (

@@ -31,9 +31,10 @@ Public Class clsAccountDetail
         With frmObject
             .ptResultList(tChart, Symd, Eymd)
             .Text = "물리치료기록"
-            ' When ptResultChk is False, the user gets a message and the form is never shown.
+            ' When ptResultChk is False, the user gets a message and the form is disposed unshown.
             If frmObject.ptResultChk = False Then
                 Msg("해당 환자의 물리치료 기록이 없습니다.")
+                .Dispose()
                 Exit Sub
             Else
                 .Show()

@@ -47,6 +47,7 @@ Public Class clsAccountDetailPrint
                 ' Each page is saved as FILE_NM, an underscore and a zero-based index, with no
                 ' file extension.
                 bmpList.Item(i).Save(Path.Combine(sDir, String.Format("{0}_{1}", FILE_NM, i)))
+                bmpList.Item(i).Dispose()
             Next
             ' The caller receives the number of saved pages as text through returnStr.
             returnStr = bmpList.Count

@@ -44,6 +44,7 @@ Partial Public Class frmAccountDetail
                     Case 0, 1
                         With .Sheets(0)
                             If e.Button = Windows.Forms.MouseButtons.Right Then
+                                .SetActiveCell(e.Row, e.Column)
                                 If Gubun = 1 Then
                                     mnuUnCharge.Visible = True
                                     mnuDisCharge.Visible = True
@@ -58,6 +59,7 @@ Partial Public Class frmAccountDetail
                     Case 3
                         With .ActiveSheet
                             If e.Button = Windows.Forms.MouseButtons.Right Then
+                                .SetActiveCell(e.Row, e.Column)
                                 ' Tab 3 uses the detail menu instead.
                                 NaeyorkContextMenuBar.SetContextMenuEx(sprSeek, mnuDetailMenu)
                             End If
@@ -168,8 +170,7 @@ Partial Public Class frmAccountDetail
             New Action(
             Sub()
                 buttonEnabled(False)
-                naeyorkSave()
-                naeyorkClear()
+                If naeyorkSave() Then naeyorkClear()
             End Sub),
             System.Windows.Threading.DispatcherPriority.Background)
 
@@ -181,7 +182,7 @@ Partial Public Class frmAccountDetail
             System.Windows.Threading.DispatcherPriority.Background)
 
     End Sub
-    Private Sub naeyorkSave()
+    Private Function naeyorkSave() As Boolean
         Dim sGuardianName As String = Trim(txtGuardianName.Text)
         Dim sRelation As String = Trim(txtRelation.Text)
         Dim sBigo As String = Trim(txtBigo.Text)
@@ -189,14 +190,14 @@ Partial Public Class frmAccountDetail
         Dim sPymd As String = Format(DateInput.Value, "yyyyMMdd")
         Dim nadtR As New accountDetailRecord
         Dim selCount As Integer
-        ' Returning here skips the save entirely.
+        ' Returning False here skips the save and keeps the statement on screen.
         If Trim(sGuardianName) = "" Then
             MsgBox("신청인을 입력하세요.!!", MsgBoxStyle.Information, "예 시 회 사 (주)")
-            Exit Sub
+            Return False
         End If
         If Trim(sRelation) = "" Then
             MsgBox("환자와의관계를 입력하세요.!!", MsgBoxStyle.Information, "예 시 회 사 (주)")
-            Exit Sub
+            Return False
         End If
 
 
@@ -216,9 +217,11 @@ Partial Public Class frmAccountDetail
             End If
         Catch ex As Exception
             ErrLog2(ex.Message, True)
+            Return False
         End Try
+        Return True
 
-    End Sub
+    End Function
     ''' <summary>
     ''' Nothing becomes an empty string, so a missing value is written as '' instead of failing the
     ''' concatenation.

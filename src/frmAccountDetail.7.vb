@@ -80,7 +80,7 @@ Partial Public Class frmAccountDetail
 
             .pCoronaJiwonKumak += acR.totR.pCoronaJiwonKumak
 
-            detailItemAdd(_accountDetailRecords(0).dilR, acR.sntR, _accountDetailRecords(0).dlR.Ilsu)
+            detailItemAdd(_accountDetailRecords(0).dilR, acR.sntR, acR.jinryoIlsu)
 
             detailCodeAdd(_accountDetailRecords(0).dclR, acR.trR)
             detailDiseaseAdd(_accountDetailRecords(0).ddlR, acR.dsR)
@@ -198,7 +198,8 @@ Partial Public Class frmAccountDetail
             .bChong = .bChong + adR.totR.bChongKumak
             .drugMargin = .drugMargin + adR.totR.drugMargin
             .sChong = .sChong + adR.totR.sChong
-            .bbonKumak = .bbonKumak + adR.totR.boBonKumak
+            .bbonKumak = .bbonKumak + adR.totR.bBonKumak
+            .bobonKumak = .bobonKumak + adR.totR.boBonKumak
             .sbonKumak = .sbonKumak + adR.totR.sBonKumak
             .pchongKumak = .pchongKumak + adR.totR.pChongKumak
             .pbonKumak = .pbonKumak + adR.totR.pBonKumak

@@ -314,6 +314,7 @@ Partial Public Class frmAccountDetail
                 
                 yuhyungSelect = .SYuhyung
             End If
+            .Dispose()
         End With
     End Function
 

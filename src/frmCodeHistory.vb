@@ -630,6 +630,7 @@ Save_Exit:
                 If Trim(jyR.DC) = "1" Then
                     On Error Resume Next
                     If tHanbang AndAlso ChunalistRepository.IsSubmit(jyR.jrAuto, jyR.Auto, jyR.Saup, jyR.Ymd) Then
+                        On Error GoTo 0
                         GoTo Continue1
                     End If
                     Call deletedUpdate(jyR, jyTbl, jiTbl, syTbl, chTbl, laTbl, sTbl)
@@ -944,7 +945,7 @@ UPDATE {0} SET
             My_EXECUTE(myCon, strSql, dbName)
 
             If Trim(Weibgu) = "1" Then
-                strSql = " UPDATE md SET "
+                strSql = " UPDATE " & If(tHanbang, "hmd", "md") & " SET "
                 strSql = strSql & vbCrLf & " md_dc = '1' "
                 strSql = strSql & vbCrLf & " WHERE md_saup IN ( '01', '02', '03', '04' ) "
                 strSql = strSql & vbCrLf & " AND md_jyauto = " & jyR.Auto & " "

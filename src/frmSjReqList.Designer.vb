@@ -490,6 +490,7 @@ Partial Class frmSjReqList
         Me.sprSjExport_상세항목.Cells.Get(1, 8).Value = "총액"
         Me.sprSjExport_상세항목.Cells.Get(1, 8).VerticalAlignment = FarPoint.Win.Spread.CellVerticalAlignment.Center
         Me.sprSjExport_상세항목.Cells.Get(1, 9).CellType = TextCellType19
+        Me.sprSjExport_상세항목.Cells.Get(1, 9).ColumnSpan = 3
         Me.sprSjExport_상세항목.Cells.Get(1, 9).Font = New System.Drawing.Font("맑은 고딕", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(129, Byte))
         Me.sprSjExport_상세항목.Cells.Get(1, 9).ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.sprSjExport_상세항목.Cells.Get(1, 9).HorizontalAlignment = FarPoint.Win.Spread.CellHorizontalAlignment.Center

@@ -178,11 +178,12 @@ Public Class frmSjReqList
 
 
     Private Sub sprList_CellClick(sender As Object, e As CellClickEventArgs) Handles sprList.CellClick
-        ' Header clicks are ignored. A right click only opens the menu, and delete and export then
-        ' act on the sheet's active row.
+        ' Header clicks are ignored. A right click makes its row active and opens the menu, and
+        ' delete and export then act on the sheet's active row.
         If e.ColumnHeader = True Then Exit Sub
 
         If e.Button = Windows.Forms.MouseButtons.Right Then
+            sprList.ActiveSheet.SetActiveCell(e.Row, e.Column)
             ctmsMenu.Show(Windows.Forms.Cursor.Position)
         Else
             Dim osrlR As New sjReqListRecord

@@ -391,10 +391,10 @@ Namespace FarPoint.Win.Spread
             EndEdit(True)
             Dim a As New CellClickEventArgs(r, c, e.Button, header)
             RaiseEvent CellClick(Me, a)
-            If a.Cancel OrElse header Then Exit Sub
+            If a.Cancel OrElse header OrElse e.Button <> MouseButtons.Left Then Exit Sub
             Dim s = ActiveSheet
             s.SetActiveCell(r, c)
-            If e.Button = MouseButtons.Left AndAlso TypeOf s.TypeOfCell(s.Cells, r, c) Is CheckBoxCellType AndAlso Not (s.Protect AndAlso s.Cells(r, c).Locked) Then
+            If TypeOf s.TypeOfCell(s.Cells, r, c) Is CheckBoxCellType AndAlso Not (s.Protect AndAlso s.Cells(r, c).Locked) Then
                 s.Cells(r, c).Value = Not IsTrue(s.Cells(r, c).Value)
                 RaiseEvent ButtonClicked(Me, New EditorNotifyEventArgs(r, c))
             End If

@@ -18,9 +18,10 @@ Public Class CodeHistoryTests
     End Sub
 
     ' Opens the statement, computes it for chart 00000001 over March 2025 and double-clicks the line of code.
-    Private Function Statement(code As String, Optional inpatient As Boolean = False) As belteMex.frmAccountDetail
+    Private Function Statement(code As String, Optional inpatient As Boolean = False, Optional hanbang As Boolean = False) As belteMex.frmAccountDetail
         Dim f = OpenForm()
         If inpatient Then f.optIb.Checked = True Else f.optWe.Checked = True : f.optYangbang.Checked = True
+        If hanbang Then f.optHanbang.Checked = True
         f.txtSChart.Text = "00000001"
         f.txtSYuhyung.Text = "01"
         f.StartDatePicker.Value = New Date(2025, 3, 1)
@@ -115,6 +116,23 @@ Public Class CodeHistoryTests
         Assert.Equal("2", Rows(J, "SELECT jr_etc3 FROM jr202503 WHERE jr_auto = 2").Rows(0)(0))
         f.cmdStart.PerformClick()
         Assert.Equal(1, Enumerable.Range(0, f.NaeyorkSpread.ActiveSheet.RowCount).Count(Function(r) CStr(f.NaeyorkSpread.ActiveSheet.Cells(r, 0).Value & "") = "MED1"))
+    End Sub
+
+    ' A cancelled Korean-medicine inpatient row is ended in hmd, not in md.
+    <Fact>
+    Public Sub ACancelledHanbangInpatientRowIsEndedInHmd()
+        Run(Prefix & "_mis01", "CREATE TABLE jr202503 LIKE jr_template; CREATE TABLE jy202503 LIKE jy_template;
+            INSERT INTO jy202503 (jy_auto, jy_jrauto, jy_saup, jy_weibgu, jy_chart, jy_yuhyung, jy_jinchal, jy_ymd, jy_dc, jy_dup, jy_yscode, jy_myung, jy_hcode, jy_mcode, jy_gu, jy_danga, jy_ilto, jy_haesu, jy_chongto, jy_htoyak) VALUES
+            (1,0,'01','1','00000001','01','01','20250310','0',1,'HMED','한약제제','03','02','',789,1,0,3,0);")
+        Run(MainDb, "INSERT INTO md (md_jyauto, md_chart, md_ymd, md_yscode, md_dc, md_saup) VALUES (1,'00000001','20250310','HMED','0','01');
+            INSERT INTO hmd (md_jyauto, md_chart, md_ymd, md_yscode, md_dc, md_saup) VALUES (1,'00000001','20250310','HMED','0','01');")
+        Dim h = History(Statement("HMED", True, True), "HMED")
+        h.sprCode.ActiveSheet.Cells(0, 0).Value = True
+        CallPrivate(h, "sprCode_ButtonClicked", h.sprCode, New EditorNotifyEventArgs(0, 0))
+        h.cmdSave.PerformClick()
+        Pump()
+        Assert.Equal("1", Rows(Prefix & "_mis01", "SELECT jy_dc FROM jy202503").Rows(0)(0))
+        Assert.Equal({"1", "0"}, {Rows(MainDb, "SELECT md_dc FROM hmd").Rows(0)(0), Rows(MainDb, "SELECT md_dc FROM md").Rows(0)(0)})
     End Sub
 
     <Fact>

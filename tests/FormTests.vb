@@ -279,7 +279,13 @@ Public Class FormTests
 
     <Fact>
     Public Sub DischargeMovesTheRowToTheDischargedListAndCancelMovesItBack()
+        Run(MainDb, "INSERT INTO it (it_chart, it_ibymd, it_fymd, it_teymd, it_etc17, it_tedaegi, it_gubun, it_suname, it_bscode) VALUES ('00000005','20240303','20240303','','" & today & "','2','2','최예정','003010101');
+            INSERT INTO ich (ch_itauto, ch_chart, ch_ibymd, ch_saup, ch_yuhyung, ch_startymd, ch_endymd, ch_jabo) VALUES (3,'00000005','20240303','01','01','20240303','','0');")
         Dim f = OpenForm()
+        ' The menu acts on the row right-clicked, not on the active first row.
+        Mouse(f.sprSeek, "OnMouseClick", 1, 0, MouseButtons.Right)
+        MenuClick(f, "퇴원처리")
+        Assert.Equal("홍길동", Cell(f.sprSeek.ActiveSheet, 0, "수진자명"))
         Mouse(f.sprSeek, "OnMouseClick", 0, 0, MouseButtons.Right)
         MenuClick(f, "퇴원처리")
         Assert.Equal(0, f.sprSeek.ActiveSheet.RowCount)

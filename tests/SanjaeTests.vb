@@ -101,9 +101,9 @@ Public Class SanjaeTests
         Assert.Equal(4, Sheet("202401060006", "상세항목").Count)
     End Sub
 
-    ' A left click on a row of the grid at its place on screen (headers and rows 20 px, columns 60 px).
-    Private Sub ClickRow(spr As FarPoint.Win.Spread.FpSpread, row As Integer)
-        CallPrivate(spr, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 5, 20 * spr.ActiveSheet.ColumnHeader.RowCount + 20 * row + 5, 0))
+    ' A click on a row of the grid at its place on screen (headers and rows 20 px, columns 60 px).
+    Private Sub ClickRow(spr As FarPoint.Win.Spread.FpSpread, row As Integer, Optional button As MouseButtons = MouseButtons.Left)
+        CallPrivate(spr, "OnMouseClick", New MouseEventArgs(button, 1, 5, 20 * spr.ActiveSheet.ColumnHeader.RowCount + 20 * row + 5, 0))
     End Sub
 
     ' 청구 리스트: the business's outpatient claims ending in the dates, a claim's items, its file from the stored rows, the delete.
@@ -143,12 +143,14 @@ Public Class SanjaeTests
         Dim x = Sheet("202401050001", "상세항목", True)
         Assert.Equal({"9901", "KBI1", "37500"}, {x(4)("A"), x(4)("B"), x(4)("I") & ""})
         Assert.Equal("BI2", x(5)("B"))
+        ' The menu acts on the row right-clicked, not the one clicked before.
+        ClickRow(l.sprList, 1, MouseButtons.Right)
         Answer(DialogResult.Yes)
         l.mnuDelete.PerformClick()
         Pump()
-        Dim d = Rows(MainDb, "SELECT srl_dc, srl_dcuser, srl_dcdate FROM sjreqlist WHERE srl_auto = 2").Rows(0)
+        Dim d = Rows(MainDb, "SELECT srl_dc, srl_dcuser, srl_dcdate FROM sjreqlist WHERE srl_auto = 1").Rows(0)
         Assert.Equal({"1", "admin", 14}, {d!srl_dc, d!srl_dcuser, CStr(d!srl_dcdate).Length})
-        Assert.Equal({"202401100001"}, Enumerable.Range(0, s.RowCount).Select(Function(r) CStr(s.Cells(r, 0).Value)).ToArray())
+        Assert.Equal({"202401050001"}, Enumerable.Range(0, s.RowCount).Select(Function(r) CStr(s.Cells(r, 0).Value)).ToArray())
         Assert.Equal(0, c.RowCount)
         l.btnExit.PerformClick()
         Assert.Empty(Application.OpenForms.OfType(Of belteMex.frmSjReqList))

@@ -50,6 +50,15 @@ Public Class SavePrintTests
         Calculate()
         Assert.Equal("이외래", f.txtSuname.Text)
         Dim before As String = Shown()
+        ' No applicant: nothing is saved and the statement stays on screen.
+        f.txtGuardianName.Text = ""
+        Answer(DialogResult.OK)
+        f.cmdSave.PerformClick()
+        Pump()
+        Assert.Contains("신청인을 입력하세요.!!", Messages)
+        Assert.Equal(0, Rows(MainDb, "SELECT * FROM detaillist").Rows.Count)
+        Assert.Equal(before, Shown())
+        f.txtGuardianName.Text = "이외래"
         f.cmdSave.PerformClick()
         Pump()
         Dim dl = Rows(MainDb, "SELECT * FROM detaillist")
@@ -57,7 +66,8 @@ Public Class SavePrintTests
         Dim auto = dl.Rows(0)("dl_auto")
         Assert.Equal(5, Rows(MainDb, "SELECT * FROM detailcodelist WHERE dcl_dlauto = " & auto).Rows.Count)
         Assert.Equal(1, Rows(MainDb, "SELECT * FROM detaildiseaselist WHERE ddl_dlauto = " & auto).Rows.Count)
-        Assert.Equal(1, Rows(MainDb, "SELECT * FROM detailitemlist WHERE dil_dlauto = " & auto).Rows.Count)
+        ' Two visit days, on the header and on the item totals alike.
+        Assert.Equal({2, 2}, {CInt(dl.Rows(0)("dl_ilsu")), CInt(Rows(MainDb, "SELECT dil_ilsu FROM detailitemlist WHERE dil_dlauto = " & auto).Rows.Cast(Of DataRow).Single()(0))})
         Assert.Equal("", f.txtChart.Text)
 
         f.stabList.SelectedTabIndex = 3

@@ -148,7 +148,7 @@ CREATE TABLE IF NOT EXISTS trusttreatment (
   tt_auto BIGINT NOT NULL AUTO_INCREMENT PRIMARY KEY, tt_tlauto BIGINT, tt_ymd VARCHAR(8), tt_yscode VARCHAR(20),
   tt_dup INT NOT NULL DEFAULT 0, tt_gu VARCHAR(1), tt_danga DOUBLE NOT NULL DEFAULT 0, tt_ilto DOUBLE NOT NULL DEFAULT 0,
   tt_haesu INT NOT NULL DEFAULT 0, tt_htoyak DOUBLE NOT NULL DEFAULT 0, tt_chongto INT NOT NULL DEFAULT 0,
-  tt_hcode VARCHAR(2), tt_dc VARCHAR(1), tt_dcdate VARCHAR(14), tt_dcuser VARCHAR(20),
+  tt_hcode VARCHAR(2), tt_mcode VARCHAR(2), tt_dc VARCHAR(1), tt_dcdate VARCHAR(14), tt_dcuser VARCHAR(20),
   KEY (tt_tlauto), KEY (tt_ymd, tt_yscode)
 ) DEFAULT CHARSET=utf8mb4;
 

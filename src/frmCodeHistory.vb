@@ -1174,7 +1174,7 @@ UPDATE {0} SET
             .Htoyak = dR("tt_htoyak")
             .Chongto = dR("tt_chongto")
             .hCode = Trim(dR("tt_hcode") & "")
-            .mCode = Trim(dR("tt_hcode") & "")
+            .mCode = Trim(dR("tt_mcode") & "")
 
 
             .mIlto = dR("tt_dup")

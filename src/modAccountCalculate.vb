@@ -580,7 +580,7 @@ end2:
     ''' </summary>
     Private Sub trustLinesFill(lines As DataTable, oclR As calculateListRecord)
         Dim db As String = "`" & WSREC.DBDir & "`."
-        paramFill(lines, "SELECT tl_ymd jy_ymd, tt_yscode jy_yscode, IFNULL(jk_ycode, '') jy_ycode, '' jy_myung, tt_hcode jy_hcode, tt_hcode jy_mcode, tt_gu jy_gu, " &
+        paramFill(lines, "SELECT tl_ymd jy_ymd, tt_yscode jy_yscode, IFNULL(jk_ycode, '') jy_ycode, '' jy_myung, tt_hcode jy_hcode, tt_mcode jy_mcode, tt_gu jy_gu, " &
                   "'*' jy_wecode, tt_danga jy_danga, tt_ilto jy_ilto, tt_haesu jy_haesu, tt_chongto jy_chongto, tt_htoyak jy_htoyak, '1' jy_trust " &
                   "FROM " & db & "trustlist INNER JOIN " & db & "trusttreatment ON tl_auto = tt_tlauto AND tl_ymd = tt_ymd " &
                   "LEFT JOIN " & db & "jk ON jk_code = tt_yscode AND jk_ymd = (SELECT MAX(jk_ymd) FROM " & db & "jk WHERE jk_code = tt_yscode AND jk_ymd <= tt_ymd) " &

@@ -138,7 +138,7 @@ Public Class CodeHistoryTests
     <Fact>
     Public Sub AnInpatientTrustRowIsListedChangedAndRecalculated()
         Run(MainDb, "INSERT INTO trustlist VALUES (1,'20250310','01','00000001','01','01','0');
-            INSERT INTO trusttreatment (tt_auto, tt_tlauto, tt_ymd, tt_yscode, tt_dup, tt_gu, tt_danga, tt_ilto, tt_chongto, tt_hcode, tt_dc) VALUES (7,1,'20250310','TR1',1,'',1000,1,2,'09','0');
+            INSERT INTO trusttreatment (tt_auto, tt_tlauto, tt_ymd, tt_yscode, tt_dup, tt_gu, tt_danga, tt_ilto, tt_chongto, tt_hcode, tt_mcode, tt_dc) VALUES (7,1,'20250310','TR1',1,'',1000,1,2,'09','02','0');
             INSERT INTO jk VALUES ('TR1','20000101','KTR1');")
         Dim f = Statement("TR1", True)
         Assert.Equal("2,000", Amount(f, "TR1"))
@@ -147,6 +147,7 @@ Public Class CodeHistoryTests
         With h.sprCode.ActiveSheet
             Assert.Equal(1, .RowCount)
             Assert.Equal("2025-03-10", .Cells(0, 1).Text)
+            Assert.Equal("02", .Cells(0, .Columns("목").Index).Text)
             .Cells(0, .Columns("일투").Index).Value = 2
         End With
         h.cmdSave.PerformClick()

@@ -52,7 +52,7 @@ start_printer() {
   mkdir -p "$HOME/PDF"  # where CUPS-PDF writes (Out ${HOME}/PDF); it makes the folder only with its first file
 }
 
-# make_db NAME: creates database NAME from db/schema.sql (dropping it first when asked)
+# make_db NAME: creates database NAME from db/schema.sql
 make_db() {
   mysql -e "CREATE DATABASE IF NOT EXISTS \`$1\` CHARACTER SET utf8mb4"
   mysql "$1" < "$ROOT/db/schema.sql"

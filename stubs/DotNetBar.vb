@@ -137,8 +137,7 @@ Namespace DevComponents.DotNetBar
         Public Sub SetContextMenuEx(control As Control, item As ButtonItem)
             If control Is Nothing OrElse item Is Nothing Then Exit Sub
             _menu.Items.Clear()
-            For Each it As ToolStripItem In item.DropDownItems
-                Dim subItem As ToolStripItem = it
+            For Each subItem As ToolStripItem In item.DropDownItems
                 If subItem.Available Then _menu.Items.Add(subItem.Text, subItem.Image, Sub() subItem.PerformClick())
             Next
             If control.IsHandleCreated AndAlso control.Visible Then _menu.Show(control, control.PointToClient(Cursor.Position))

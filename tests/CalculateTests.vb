@@ -1,7 +1,7 @@
 Imports pelnodexModCommon
 Imports pelnodexCalculateStructure.clsCalculateStructure
 
-' Issue 5: the statement calculation (modAccountCalculate.accountCalculate) and the 계산 button's total rows.
+' The statement calculation (modAccountCalculate.accountCalculate) and the 계산 button's total rows.
 Public Class CalculateTests
     Public Sub New()
         TestHost.Reset()

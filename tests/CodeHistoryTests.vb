@@ -1,7 +1,7 @@
 Imports pelnodexModCommon
 Imports FarPoint.Win.Spread
 
-' Issue 9: the code-history editor opened from the statement's treatment lines.
+' The code-history editor opened from the statement's treatment lines.
 Public Class CodeHistoryTests
     Implements IDisposable
     Private ReadOnly J As String = Prefix & "_jinryo01"
@@ -17,8 +17,8 @@ Public Class CodeHistoryTests
         Next
     End Sub
 
-    ' Opens the statement, computes it for chart 00000001 over March 2025 and double-clicks the line of code.
-    Private Function Statement(code As String, Optional inpatient As Boolean = False, Optional hanbang As Boolean = False) As belteMex.frmAccountDetail
+    ' Opens the statement and computes it for chart 00000001 over March 2025.
+    Private Function Statement(Optional inpatient As Boolean = False, Optional hanbang As Boolean = False) As belteMex.frmAccountDetail
         Dim f = OpenForm()
         If inpatient Then f.optIb.Checked = True Else f.optWe.Checked = True : f.optYangbang.Checked = True
         If hanbang Then f.optHanbang.Checked = True
@@ -66,7 +66,7 @@ Public Class CodeHistoryTests
     <Fact>
     Public Sub ListsTheCodesRowsOverThePeriod()
         Visits()
-        Dim f = Statement("MED1")
+        Dim f = Statement()
         Dim h = History(f, "MED1")
         Assert.NotSame(h, History(f, "MED1"))
         Assert.True(h.IsDisposed)
@@ -81,7 +81,7 @@ Public Class CodeHistoryTests
     <Fact>
     Public Sub AChangedDailyDoseIsSavedWithItsReduceRowAndRecalculated()
         Visits()
-        Dim f = Statement("MED1")
+        Dim f = Statement()
         Assert.Equal("2,700", Amount(f, "MED1", "2025-03-05"))
         Dim h = History(f, "MED1")
         With h.sprCode.ActiveSheet
@@ -105,7 +105,7 @@ Public Class CodeHistoryTests
     <Fact>
     Public Sub ACancelledRowIsMarkedAndLeavesTheStatement()
         Visits()
-        Dim f = Statement("MED1")
+        Dim f = Statement()
         Dim h = History(f, "MED1")
         h.sprCode.ActiveSheet.Cells(1, 0).Value = True
         CallPrivate(h, "sprCode_ButtonClicked", h.sprCode, New EditorNotifyEventArgs(1, 0))
@@ -115,7 +115,7 @@ Public Class CodeHistoryTests
         Assert.Equal({"1", "admin"}, {jy(0), jy(1)})
         Assert.Equal("2", Rows(J, "SELECT jr_etc3 FROM jr202503 WHERE jr_auto = 2").Rows(0)(0))
         f.cmdStart.PerformClick()
-        Assert.Equal(1, Enumerable.Range(0, f.NaeyorkSpread.ActiveSheet.RowCount).Count(Function(r) CStr(f.NaeyorkSpread.ActiveSheet.Cells(r, 0).Value & "") = "MED1"))
+        Assert.Equal(1, Enumerable.Range(0, f.NaeyorkSpread.ActiveSheet.RowCount).Count(Function(r) f.NaeyorkSpread.ActiveSheet.Cells(r, 0).Value & "" = "MED1"))
     End Sub
 
     ' A cancelled Korean-medicine inpatient row is ended in hmd, not in md.
@@ -126,7 +126,7 @@ Public Class CodeHistoryTests
             (1,0,'01','1','00000001','01','01','20250310','0',1,'HMED','한약제제','03','02','',789,1,0,3,0);")
         Run(MainDb, "INSERT INTO md (md_jyauto, md_chart, md_ymd, md_yscode, md_dc, md_saup) VALUES (1,'00000001','20250310','HMED','0','01');
             INSERT INTO hmd (md_jyauto, md_chart, md_ymd, md_yscode, md_dc, md_saup) VALUES (1,'00000001','20250310','HMED','0','01');")
-        Dim h = History(Statement("HMED", True, True), "HMED")
+        Dim h = History(Statement(True, True), "HMED")
         h.sprCode.ActiveSheet.Cells(0, 0).Value = True
         CallPrivate(h, "sprCode_ButtonClicked", h.sprCode, New EditorNotifyEventArgs(0, 0))
         h.cmdSave.PerformClick()
@@ -140,7 +140,7 @@ Public Class CodeHistoryTests
         Run(MainDb, "INSERT INTO trustlist VALUES (1,'20250310','01','00000001','01','01','0');
             INSERT INTO trusttreatment (tt_auto, tt_tlauto, tt_ymd, tt_yscode, tt_dup, tt_gu, tt_danga, tt_ilto, tt_chongto, tt_hcode, tt_mcode, tt_dc) VALUES (7,1,'20250310','TR1',1,'',1000,1,2,'09','02','0');
             INSERT INTO jk VALUES ('TR1','20000101','KTR1');")
-        Dim f = Statement("TR1", True)
+        Dim f = Statement(True)
         Assert.Equal("2,000", Amount(f, "TR1"))
         Assert.Equal("Y", f.NaeyorkSpread.ActiveSheet.Cells(Line(f, "TR1"), f.NaeyorkSpread.ActiveSheet.Columns("위탁진료관리").Index).Text)
         Dim h = History(f, "TR1")
@@ -168,7 +168,7 @@ Public Class CodeHistoryTests
         Run(J, "CREATE TABLE jy202503 LIKE jy_template; CREATE TABLE ji202503 LIKE jy_template;
             INSERT INTO jy202503 " & cols & " VALUES (1,0,'01','1','00000001','01','01','20250310','0',1,'IB1','입원료','02','01','',500,1,0,1,0);
             INSERT INTO ji202503 " & cols & " VALUES (1,0,'01','1','00000001','01','01','20250311','0',1,'IB1','입원료','02','01','',500,3,0,1,0);")
-        Dim f = Statement("IB1", True)
+        Dim f = Statement(True)
         Dim h = History(f, "IB1")
         With h.sprCode.ActiveSheet
             Assert.Equal(1, .RowCount)
@@ -186,7 +186,7 @@ Public Class CodeHistoryTests
         Visits()
         Run(MainDb, "CREATE TABLE ch202503 LIKE ch_template; INSERT INTO ch202503 (ch_jrauto, ch_jyauto, ch_gubun, ch_ymd, ch_saup, ch_weibgu, ch_chart, ch_yuhyung, ch_jinchal, ch_yscode, ch_dc, ch_chk)
             VALUES (1,1,'01','20250305','01','2','00000001','01','01','MED1','0','1');")
-        Dim h = History(Statement("MED1"), "MED1")
+        Dim h = History(Statement(), "MED1")
         Dim s = h.sprCode.ActiveSheet
         Answer()
         CallPrivate(h, "sprCode_CellClick", h.sprCode, New CellClickEventArgs(0, 0, MouseButtons.Left, True))
@@ -211,7 +211,7 @@ Public Class CodeHistoryTests
     Public Sub ARowReportedToNimsIsLockedAndCannotBeCancelled()
         Visits()
         Run(J, "INSERT INTO nimsreport VALUES (1, '20250305');")
-        Dim h = History(Statement("MED1"), "MED1")
+        Dim h = History(Statement(), "MED1")
         Dim s = h.sprCode.ActiveSheet
         Dim click As New CellClickEventArgs(0, 5, MouseButtons.Left, False)
         CallPrivate(h, "sprCode_CellClick", h.sprCode, click)
@@ -229,7 +229,7 @@ Public Class CodeHistoryTests
     <Fact>
     Public Sub TheGColumnOffersTheTypesCodesAndTheChosenOneIsSaved()
         Visits()
-        Dim h = History(Statement("MED1"), "MED1")
+        Dim h = History(Statement(), "MED1")
         Dim s = h.sprCode.ActiveSheet
         CallPrivate(h, "sprCode_CellClick", h.sprCode, New CellClickEventArgs(0, 3, MouseButtons.Left, False))
         Dim g = DirectCast(s.Cells(0, 3).CellType, GrapeCity.Win.Spread.InputMan.CellType.GcComboBoxCellType)

@@ -1,6 +1,6 @@
 Imports pelnodexModCommon
 
-' Issue 2: the base tables and the database helpers they rest on.
+' The base tables and the database helpers they rest on.
 Public Class DatabaseTests
     Public Sub New()
         TestHost.Reset()

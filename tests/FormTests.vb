@@ -2,7 +2,7 @@ Imports FarPoint.Win.Spread
 Imports pelnodexModCommon
 Imports belteMex
 
-' Issue 6: the statement form's jobs, run through the form as clsAccountDetail opens it.
+' The statement form's jobs, run through the form as clsAccountDetail opens it.
 Public Class FormTests
     Implements IDisposable
 

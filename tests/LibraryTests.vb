@@ -4,7 +4,7 @@ Imports pelnodexModCommon
 Imports pelnodexModComSpread
 Imports pelnodexCalculateStructure.clsCalculateStructure
 
-' Issue 4: the rules and error paths of the shared libraries (lib/) that the jobs rest on.
+' The rules and error paths of the shared libraries (lib/) that the jobs rest on.
 Public Class LibraryTests
     Public Sub New()
         TestHost.Reset()

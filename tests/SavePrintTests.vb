@@ -1,7 +1,7 @@
 Imports pelnodexModCommon
 Imports FarPoint.Win.Spread
 
-' Save, reload, delete, print, receipt and page count of the statement form (issue 7).
+' Save, reload, delete, print, receipt and page count of the statement form.
 Public Class SavePrintTests
     Implements IDisposable
     Private f As belteMex.frmAccountDetail
@@ -185,11 +185,11 @@ Public Class SavePrintTests
         npR.Pages = 2
         modCommon.BaseListR.실손보험청구.CIcorpName = "보험사"
         Dim ret As String = ""
-        Assert.True(New belteMex.clsAccountDetailPrint(npR).Print(True, ret, "w7img"))
+        Assert.True(New belteMex.clsAccountDetailPrint(npR).Print(True, ret, "pageimg"))
         Assert.Equal("2", ret)
         Dim dir = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ProgramFilesX86), "Fenvilia", "Files")
         For i As Integer = 0 To 1
-            Using img = Image.FromFile(IO.Path.GetFullPath(IO.Path.Combine(dir, "w7img_" & i)))
+            Using img = Image.FromFile(IO.Path.GetFullPath(IO.Path.Combine(dir, "pageimg_" & i)))
                 Assert.Equal(827, img.Width)
             End Using
         Next

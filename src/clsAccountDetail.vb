@@ -19,9 +19,9 @@ Public Class clsAccountDetail
             If authReadFromID(tUsrR, "진료내역출력", True) = False Then Exit Sub
         End If
 
-        Dim newfrmAddPatientList = New frmAccountDetail With {.CurrentUser = tUsrR}
-        newfrmAddPatientList.firstSetting(tSaup, tWeibgu, tChart, tYuhyung, tYmd, tHanbang, dataIndex, sSymd, sEymd, sIbymd)
-        newfrmAddPatientList.Show()
+        Dim newfrmAccountDetail = New frmAccountDetail With {.CurrentUser = tUsrR}
+        newfrmAccountDetail.firstSetting(tSaup, tWeibgu, tChart, tYuhyung, tYmd, tHanbang, dataIndex, sSymd, sEymd, sIbymd)
+        newfrmAccountDetail.Show()
 
     End Sub
 

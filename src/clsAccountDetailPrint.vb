@@ -282,13 +282,11 @@ Public Class clsAccountDetailPrint
 
         Dim oDclr() As detailCodeListRecord = Nothing
         ReDim Preserve oDclr(0)
-        Dim ii%
         With _printRecord
             ' Rows are read from index 1 upward, 20 per page. For example, page 2 covers
             ' dclR(21) to dclR(40). Index 0 is never printed, and the loop stops early at the
             ' array's upper bound.
-            ii = (.Page - 1) * 20 + 1
-            For nRow = ii To .Page * 20
+            For nRow = (.Page - 1) * 20 + 1 To .Page * 20
                 If nRow > UBound(_printRecord.dclR) Then Exit For
                 Call nPrint(yPit, .dclR(nRow), _printRecord.Saup)
                 ' Only the current page's rows are collected into oDclr, and that collection

@@ -127,7 +127,7 @@ Partial Public Class frmAccountDetail
     End Sub
     Private Sub cmdStart_Click(eventSender As Object, eventArgs As EventArgs) Handles cmdStart.Click
         Dim sSaup, sWeibgu, sChart, sYuhyung, sSymd, sEymd As String
-        Dim ilsu As Integer = 0
+        Dim hanCheck As Integer = 0
         Dim sIndex, sCorona As String
         sIndex = "0"
         sCorona = "0"
@@ -156,7 +156,7 @@ Partial Public Class frmAccountDetail
         If Trim(sWeibgu) = "1" Then
             ' When the exception box is checked, the admission date stays empty and is not used to
             ' narrow the stay.
-            If Not _exceptionCheck.Checked Then
+            If Not exceptionCheck.Checked Then
                 ' Dashes are stripped so the admission date matches the yyyyMMdd form used in the
                 ' queries.
                 sIbymd = Replace(txtSIbymd.Text, "-", "")
@@ -178,16 +178,16 @@ Partial Public Class frmAccountDetail
             MsgBox("종료일자가 현재일자이후 2년경과되었습니다.!!", MsgBoxStyle.Information, "가온 정보 (주)")
             Exit Sub
         End If
-        ' ilsu is 1 for optYangbang, 2 for optHanbang, and 0 when neither is checked.
+        ' hanCheck is 1 for optYangbang, 2 for optHanbang, and 0 when neither is checked.
         If optYangbang.Checked = True Then
-            ilsu = 1
+            hanCheck = 1
         ElseIf optHanbang.Checked = True Then
-            ilsu = 2
+            hanCheck = 2
         End If
-        ' An outpatient run must pick one of the two, because ilsu 0 is only allowed for
+        ' An outpatient run must pick one of the two, because hanCheck 0 is only allowed for
         ' inpatients.
         If Trim(sWeibgu) = "2" Then
-            If ilsu = 0 Then
+            If hanCheck = 0 Then
                 Msg("외래인 경우 양방이나 한방을 선택하여야 합니다.", MessageBoxButtons.OK, 1, "")
                 Exit Sub
             End If
@@ -202,7 +202,7 @@ Partial Public Class frmAccountDetail
         ' Colour tables are reloaded on every run because which tables load depends on the current
         ' check boxes.
         YsColorRead()
-        naeyorkStart(sSaup, sWeibgu, sChart, sYuhyung, sSymd, sEymd, "", ilsu, sIndex, sCorona, sIbymd)
+        naeyorkStart(sSaup, sWeibgu, sChart, sYuhyung, sSymd, sEymd, "", hanCheck, sIndex, sCorona, sIbymd)
         buttonEnabled(True)
     End Sub
     Private Sub YsColorRead()

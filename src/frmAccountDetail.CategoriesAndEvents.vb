@@ -359,9 +359,9 @@ Partial Public Class frmAccountDetail
         End If
     End Sub
     Private Sub stabList_SelectedTabChanged(sender As Object, e As SuperTabStripSelectedTabChangedEventArgs) Handles stabList.SelectedTabChanged
-        ' onLoading becomes True only at the end of Load, so tab changes raised while the form is
+        ' loadCompleted becomes True only at the end of Load, so tab changes raised while the form is
         ' being built are skipped. listLoad therefore does not run before then.
-        If Not onLoading Then Exit Sub
+        If Not loadCompleted Then Exit Sub
         Select Case stabList.SelectedTabIndex
             ' Only tabs 0 and 1 hide the search boxes. Tabs 2 and 3 leave them as they were, and
             ' listLoad runs for every index.
@@ -388,7 +388,7 @@ Partial Public Class frmAccountDetail
         AddHandler sprSeek.LeftChange, Sub(sender2, e2) ControlsLocation()
         AddHandler sprSeek.ColumnWidthChanged, Sub(sender2, e2) ControlsLocation()
         ' Set last so that tab-change handling starts only after the handlers above are in place.
-        onLoading = True
+        loadCompleted = True
     End Sub
     Private Sub ControlsLocation()
         pelnodexModComSpread.modComSpread.SprHeader_Ctrl(sprSeek, 0, txtsearchChart, 0, -1)

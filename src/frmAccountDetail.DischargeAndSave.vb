@@ -69,25 +69,19 @@ Partial Public Class frmAccountDetail
         End With
     End Sub
     Private Sub mnuDisCharge_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDisCharge.Click
-        Dim Row As Integer = 0
-
         ' The row comes from the sheet's active row when the menu item is clicked.
-        Row = sprSeek.ActiveSheet.ActiveRowIndex
         ' False records the discharge.
-        dischargeAction(Row, False)
+        dischargeAction(sprSeek.ActiveSheet.ActiveRowIndex, False)
     End Sub
     Private Sub mnuUnCharge_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuUnCharge.Click
-        Dim Row As Integer = 0
-
-        Row = sprSeek.ActiveSheet.ActiveRowIndex
         ' True cancels a recorded discharge.
-        dischargeAction(Row, True)
+        dischargeAction(sprSeek.ActiveSheet.ActiveRowIndex, True)
     End Sub
     Private Sub dischargeAction(ByVal Row As Integer, Optional ByVal chargeCancel As Boolean = False)
         Dim sChart As String = ""
         Dim sFymd As String = ""
         Dim sJinchal As String = ""
-        Dim sYuhyung As String = ""
+        Dim sBsCode As String = ""
         Dim sLymd As String = ""
         Dim sIbymd As String = ""
         Dim sSuname As String = ""
@@ -101,14 +95,14 @@ Partial Public Class frmAccountDetail
             sFymd = Replace(.Cells(Row, .Columns("입원일자").Index).Text, "-", "")
             sJinchal = Trim(.Cells(Row, .Columns("진료실").Index).Text)
             ' Slashes are removed from the room code, e.g. "A/1" becomes "A1".
-            sYuhyung = Replace(.Cells(Row, .Columns("병실코드").Index).Text, "/", "")
+            sBsCode = Replace(.Cells(Row, .Columns("병실코드").Index).Text, "/", "")
             sLymd = Replace(.Cells(Row, .Columns("퇴원일자").Index).Text, "-", "")
             sIbymd = Replace(.Cells(Row, .Columns("최초입원일").Index).Text, "-", "")
             sSuname = Trim(.Cells(Row, .Columns("수진자명").Index).Text)
             sSex = Trim(.Cells(Row, .Columns("성").Index).Text)
             sAge = Trim(.Cells(Row, .Columns("나이").Index).Text)
         End With
-        disChargeUpdate(sChart, sFymd, sJinchal, sYuhyung, sLymd, sIbymd, sSuname, sSex, sAge, chargeCancel)
+        disChargeUpdate(sChart, sFymd, sJinchal, sBsCode, sLymd, sIbymd, sSuname, sSex, sAge, chargeCancel)
         ' The grid is reloaded so the row shows its new discharge state.
         Call listLoad()
     End Sub
@@ -133,9 +127,9 @@ Partial Public Class frmAccountDetail
     Private Sub optWe_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles optWe.CheckedChanged, optIb.CheckedChanged
         ' Day-by-day printing is offered only while optWe is checked.
         chkDaysPrint.Visible = optWe.Checked
-        ' The tab defaults below are applied only while onLoading is True. Otherwise only the
+        ' The tab defaults below are applied only while loadCompleted is True. Otherwise only the
         ' checkbox visibility changes.
-        If Not onLoading Then Exit Sub
+        If Not loadCompleted Then Exit Sub
 
         If optWe.Checked = True Then
             If WSREC.HanbangYn = True Then
@@ -202,7 +196,7 @@ Partial Public Class frmAccountDetail
 
 
         Try
-            ' With an inpatient record (Weibgu "2") and per-day printing checked, the entries from
+            ' With an outpatient record (Weibgu "2") and per-day printing checked, the entries from
             ' index 1 to UBound are each saved as their own statement, and entry 0 is not saved.
             ' With a single entry, UBound is 0 and nothing is written.
             If Trim(_accountDetailRecords(0).dlR.Weibgu) = "2" And chkDaysPrint.Checked = True Then

@@ -10,7 +10,7 @@ Partial Public Class frmAccountDetail
     Public Sub detailCodeInsert(ByRef dclR() As detailCodeListRecord, ByRef odclR As detailCodeListRecord)
         Dim I As Integer = 0
         Dim mKey As Integer = UBound(dclR)
-        Dim jj As Boolean = False
+        Dim found As Boolean = False
 
         ' The list is 1-based and index 0 is never read. Keys match without regard to case.
         For I = 1 To mKey
@@ -57,13 +57,13 @@ Partial Public Class frmAccountDetail
                 dclR(I).Lymd = Trim(odclR.Lymd)
             End If
 
-            jj = True
+            found = True
             Exit For
         Next I
 
         ' No record could take the item, so the array grows by one and the item is appended at the
         ' end.
-        If jj = False Then
+        If found = False Then
             mKey = mKey + 1
             ReDim Preserve dclR(mKey)
             dclR(mKey) = odclR
@@ -110,7 +110,7 @@ Partial Public Class frmAccountDetail
     Public Sub detailDiseaseInsert(ByRef ddR() As detailDiseaseListRecord, ByRef oddR As detailDiseaseListRecord)
         Dim I As Integer = 0
         Dim mKey As Integer = UBound(ddR)
-        Dim jj As Boolean = False
+        Dim found As Boolean = False
 
         For I = 1 To mKey
             ' A disease counts as a duplicate when both skCode and specialCode match, ignoring
@@ -121,11 +121,11 @@ Partial Public Class frmAccountDetail
                 Continue For
             End If
 
-            jj = True
+            found = True
             Exit For
         Next I
 
-        If jj = False Then
+        If found = False Then
             mKey = mKey + 1
             ReDim Preserve ddR(mKey)
             ddR(mKey) = oddR

@@ -42,7 +42,7 @@ Partial Public Class frmAccountDetail
         Me.optWe = New CheckBoxX() : Me.optIb = New CheckBoxX()
         Me.optAll = New CheckBoxX() : Me.optYangbang = New CheckBoxX() : Me.optHanbang = New CheckBoxX()
         Me.chkDaysPrint = New CheckBoxX() : Me.chkLicPrint = New CheckBoxX() : Me.chkCorona = New CheckBoxX()
-        Me.SkCheckBox = New CheckBoxX() : Me._exceptionCheck = New CheckBoxX()
+        Me.SkCheckBox = New CheckBoxX() : Me.exceptionCheck = New CheckBoxX()
 
         Me.txtsearchChart = New TextBoxX() : Me.txtsearchSuname = New TextBoxX()
         Me.txtSChart = New TextBoxX() : Me.txtSYuhyung = New TextBoxX() : Me.txtSIbymd = New TextBoxX()
@@ -164,7 +164,7 @@ Partial Public Class frmAccountDetail
         Me.pnlInjuk.Controls.Add(Me.cmdInjuk)
         fieldAdd(Me.pnlInjuk, 608, 6, Me.LabelX4, "유형", 32, Me.txtSYuhyung, 36)
         fieldAdd(Me.pnlInjuk, 682, 6, Me.LabelX1, "입원일", 46, Me.txtSIbymd, 84)
-        Me._exceptionCheck.SetBounds(816, 6, 60, 22) : Me._exceptionCheck.Text = "제외"
+        Me.exceptionCheck.SetBounds(816, 6, 60, 22) : Me.exceptionCheck.Text = "제외"
         fieldAdd(Me.pnlInjuk, 6, 34, Me.LabelX3, "진료기간", 58, Me.StartDatePicker, 100)
         Me.EndDatePicker.SetBounds(168, 34, 100, 22)
         fieldAdd(Me.pnlInjuk, 276, 34, Me.LabelX33, "자료구분", 58, Me.cmbIndex, 110)
@@ -173,7 +173,7 @@ Partial Public Class frmAccountDetail
         Me.chkLicPrint.SetBounds(604, 34, 80, 22) : Me.chkLicPrint.Text = "면허번호"
         Me.chkCorona.SetBounds(686, 34, 66, 22) : Me.chkCorona.Text = "코로나"
         Me.SkCheckBox.SetBounds(754, 34, 56, 22) : Me.SkCheckBox.Text = "상병"
-        Me.pnlInjuk.Controls.AddRange(New Control() {Me._exceptionCheck, Me.EndDatePicker, Me.chkDaysPrint, Me.chkLicPrint, Me.chkCorona, Me.SkCheckBox})
+        Me.pnlInjuk.Controls.AddRange(New Control() {Me.exceptionCheck, Me.EndDatePicker, Me.chkDaysPrint, Me.chkLicPrint, Me.chkCorona, Me.SkCheckBox})
         For Each d As DateTimeInput In New DateTimeInput() {DateInput, StartDatePicker, EndDatePicker}
             d.Format = DateTimePickerFormat.Custom
             d.CustomFormat = "yyyy-MM-dd"

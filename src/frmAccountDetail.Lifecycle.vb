@@ -43,5 +43,5 @@ Partial Public Class frmAccountDetail
     Private frmFoodHistoryCopy As New frmFoodHistory
     Private _printRecord As detailPrintRecord = New detailPrintRecord
     Dim dPrt As New cspDrawPrint.clsDrawPrint
-    Dim onLoading As Boolean = False
+    Dim loadCompleted As Boolean = False
 End Class

@@ -53,7 +53,7 @@ Partial Class frmAccountDetail
     Friend WithEvents StartDatePicker As DevComponents.Editors.DateTimeAdv.DateTimeInput
     Friend WithEvents mnuSanjaeList As DevComponents.DotNetBar.ButtonItem
     Friend WithEvents btn매수확인 As DevComponents.DotNetBar.ButtonItem
-    Friend WithEvents _exceptionCheck As DevComponents.DotNetBar.Controls.CheckBoxX
+    Friend WithEvents exceptionCheck As DevComponents.DotNetBar.Controls.CheckBoxX
     Friend WithEvents pnlList As DevComponents.DotNetBar.PanelEx
     Friend WithEvents sprSjExport As FarPoint.Win.Spread.FpSpread
     Friend WithEvents sprSjExport_일반항목 As FarPoint.Win.Spread.SheetView

@@ -18,7 +18,7 @@ Partial Public Class frmAccountDetail
 		Dim iRow As Integer
         Dim InSql As String
 
-        Dim sTeymd As String
+        Dim sYuhyung As String
         Dim sBirth As String
         Dim sInYmd As String
         Dim sChart As String
@@ -36,7 +36,7 @@ Partial Public Class frmAccountDetail
         Dim sKwamok As String
         Dim sSaupho As String
 
-        Dim sMaxtEndYmd As String
+        Dim sSaup As String
         Dim sMinFymd As String
         Dim sLastYmd As String
         Dim sLastCount As String
@@ -82,16 +82,15 @@ Partial Public Class frmAccountDetail
         End If
 
         pcF = -1
-        Dim mRow = tmpDt.Rows.Count
         With sprSeek.ActiveSheet
 
-            .RowCount = mRow
+            .RowCount = tmpDt.Rows.Count
             For Each DataRow As DataRow In tmpDt.Rows
                 pcF = pcF + 1
 
-                sMaxtEndYmd = Trim("" & DataRow("ch_saup") & "")
+                sSaup = Trim("" & DataRow("ch_saup") & "")
                 sChart = Trim("" & DataRow("it_chart") & "")
-                sTeymd = Trim("" & DataRow("ch_yuhyung") & "")
+                sYuhyung = Trim("" & DataRow("ch_yuhyung") & "")
                 sSuname = Trim("" & DataRow("it_suname") & "")
                 sBsnumer = Trim("" & DataRow("it_bscode") & "")
                 sInYmd = Trim("" & DataRow("it_ibymd") & "")
@@ -112,7 +111,7 @@ Partial Public Class frmAccountDetail
                 End If
 
                 .Cells(pcF, .Columns("차트번호").Index).Value = sChart
-                .Cells(pcF, .Columns("유형").Index).Value = sTeymd
+                .Cells(pcF, .Columns("유형").Index).Value = sYuhyung
                 .Cells(pcF, .Columns("수진자명").Index).Value = sSuname
                 .Cells(pcF, .Columns("병실").Index).Value = Mid(sBsnumer, 4, 4) & "/" & Mid(sBsnumer, 8, 2)
                 .Cells(pcF, .Columns("입원일자").Index).Value = Format(Val(sInYmd), "0000-00-00")
@@ -127,7 +126,7 @@ Partial Public Class frmAccountDetail
                 .Cells(pcF, .Columns("초재진").Index).Value = chojaeNameSeek("2", sChojae, sInYmd)
                 .Cells(pcF, .Columns("진료실").Index).Value = sJincharl
                 .Cells(pcF, .Columns("종별").Index).Value = sJongbl
-                .Cells(pcF, .Columns("사업").Index).Value = sMaxtEndYmd
+                .Cells(pcF, .Columns("사업").Index).Value = sSaup
                 .Cells(pcF, .Columns("과목").Index).Value = sSaupho
                 .Cells(pcF, .Columns("최초입원일").Index).Value = sMinFymd
                 .Cells(pcF, .Columns("병실코드").Index).Value = sBsnumer
@@ -167,7 +166,7 @@ Partial Public Class frmAccountDetail
         Dim sEtc17 As String
         Dim sUsername As String
         Dim sTedaegi As String
-        Dim sOutYmd As String = "0"
+        Dim sSunapEnd As String = "0"
         Dim sRemark1 As String
         Dim sRemark2 As String
         Dim sJsdChk As String
@@ -219,7 +218,7 @@ Partial Public Class frmAccountDetail
 
                 sUsername = If(tabInx = 1, Trim("" & DataRow("it_upcert") & ""), Trim("" & DataRow("it_incert") & ""))
 
-                sJsdChk = jsdSeek(Ymd, sChart, sYuhyung, sOutYmd)
+                sJsdChk = jsdSeek(Ymd, sChart, sYuhyung, sSunapEnd)
 
                 sAge = CStr(myVal(Microsoft.VisualBasic.Left(AgeCalculate(Ymd, sBirth), 3)))
 
@@ -256,7 +255,7 @@ Partial Public Class frmAccountDetail
                     Case "1", "13"
                         .Cells(pcF, 0, pcF, .ColumnCount - 1).BackColor = ColorTranslator.FromOle(&H91CADF)
                 End Select
-                If Trim(sOutYmd) = "1" Then .Cells(pcF, 0, pcF, .ColumnCount - 1).ForeColor = Color.Red
+                If Trim(sSunapEnd) = "1" Then .Cells(pcF, 0, pcF, .ColumnCount - 1).ForeColor = Color.Red
             Next
 
         End With
@@ -293,9 +292,8 @@ Partial Public Class frmAccountDetail
         End If
         obj = modCommon.DllReflection("pelnodexCalculate.dll", "clsCalculate")
         nRow = -1
-        Dim mRow = rs.Rows.Count
         Dim sp As SheetView = sprSeek.ActiveSheet
-        sp.RowCount = mRow
+        sp.RowCount = rs.Rows.Count
         For Each DataRow As DataRow In rs.Rows
             nRow = nRow + 1
 

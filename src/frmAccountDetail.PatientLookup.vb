@@ -18,7 +18,7 @@ Partial Public Class frmAccountDetail
             ' A form must stop being top-level before it can be added to another control's
             ' Controls collection.
             .TopLevel = False
-            .FormBorderStyle = 0
+            .FormBorderStyle = Windows.Forms.FormBorderStyle.None
     
             .Dock = System.Windows.Forms.DockStyle.Fill
             ' firstSetting runs before Show so the embedded form is ready when it first appears.
@@ -32,7 +32,7 @@ Partial Public Class frmAccountDetail
     Private Sub ptResultShow()
         With frmPtResultListCopy
             .TopLevel = False
-            .FormBorderStyle = 0
+            .FormBorderStyle = Windows.Forms.FormBorderStyle.None
     
             .Dock = System.Windows.Forms.DockStyle.Fill
             .Show()
@@ -44,7 +44,7 @@ Partial Public Class frmAccountDetail
     Private Sub wardNsShow()
         With frmWardNsCopy
             .TopLevel = False
-            .FormBorderStyle = 0
+            .FormBorderStyle = Windows.Forms.FormBorderStyle.None
     
             .Dock = System.Windows.Forms.DockStyle.Fill
             .Show()
@@ -56,7 +56,7 @@ Partial Public Class frmAccountDetail
     Private Sub wardVitalShow()
         With frmWardVitalCopy
             .TopLevel = False
-            .FormBorderStyle = 0
+            .FormBorderStyle = Windows.Forms.FormBorderStyle.None
     
             .Dock = System.Windows.Forms.DockStyle.Fill
             .Show()
@@ -68,7 +68,7 @@ Partial Public Class frmAccountDetail
     Private Sub wardNtpShow()
         With frmWardNtpCopy
             .TopLevel = False
-            .FormBorderStyle = 0
+            .FormBorderStyle = Windows.Forms.FormBorderStyle.None
     
             .Dock = System.Windows.Forms.DockStyle.Fill
             .Show()
@@ -80,7 +80,7 @@ Partial Public Class frmAccountDetail
     Private Sub wardNtprShow()
         With frmWardNtprCopy
             .TopLevel = False
-            .FormBorderStyle = 0
+            .FormBorderStyle = Windows.Forms.FormBorderStyle.None
     
             .Dock = System.Windows.Forms.DockStyle.Fill
             .Show()
@@ -92,7 +92,7 @@ Partial Public Class frmAccountDetail
     Private Sub wardActingShow()
         With frmWardActingCopy
             .TopLevel = False
-            .FormBorderStyle = 0
+            .FormBorderStyle = Windows.Forms.FormBorderStyle.None
     
             .Dock = System.Windows.Forms.DockStyle.Fill
             .Show()
@@ -104,7 +104,7 @@ Partial Public Class frmAccountDetail
     Private Sub foodHistoryShow()
         With frmFoodHistoryCopy
             .TopLevel = False
-            .FormBorderStyle = 0
+            .FormBorderStyle = Windows.Forms.FormBorderStyle.None
 
             .Dock = System.Windows.Forms.DockStyle.Fill
             .firstSetting(True)
@@ -187,7 +187,7 @@ Partial Public Class frmAccountDetail
     Private Sub chartLoad(ByVal Saup As String, ByVal Weibgu As String, ByVal Chart As String, ByVal Yuhyung As String, ByVal Ymd As String, _
         Optional ByVal dataIndex As String = "", Optional ByVal sSymd As String = "", Optional ByVal sEymd As String = "", Optional ByVal sIbymd As String = "")
         Dim symd As String = ""
-        Dim myTemp As String
+        Dim eymd As String
 
         ' Later code reads the business code back as the first two characters of this text, so
         ' Saup is expected to be two characters long.
@@ -207,13 +207,13 @@ Partial Public Class frmAccountDetail
             symd = Ymd
             If Trim(sSymd) <> "" Then symd = sSymd
 
-            myTemp = sEymd
-            If Trim(sEymd) = "" Then myTemp = Ymd
+            eymd = sEymd
+            If Trim(sEymd) = "" Then eymd = Ymd
 
             ' Val drops any separators and the mask inserts dashes, so the digits 12345678 become
             ' "1234-56-78".
             StartDatePicker.Value = Format(Val(symd), "0000-00-00")
-            EndDatePicker.Value = Format(Val(myTemp), "0000-00-00")
+            EndDatePicker.Value = Format(Val(eymd), "0000-00-00")
 
             Yuhyung = yuhyungSelect(Chart, Yuhyung, Ymd)
 
@@ -325,7 +325,7 @@ Partial Public Class frmAccountDetail
         Dim Ymd As String = Format(Now, "yyyyMMdd")
         Dim Sql As String
         Dim AdoRs As DataTable
-        Dim Tong As String
+        Dim Ibymd As String
 
         tmpData = ""
 
@@ -343,16 +343,16 @@ Partial Public Class frmAccountDetail
             Yuhyung = Mid(tmpData, 9, 2)
             ' tmpData holds the chart number in characters 1-8, the insurance type in 9-10 and the
             ' admission date in 11-18.
-            Tong = Mid(tmpData, 11, 8)
+            Ibymd = Mid(tmpData, 11, 8)
             ' Both values are yyyyMMdd strings, so string order matches date order; Ymd becomes
             ' the later of today and the admission date.
-            If Trim(Ymd) < Trim(Tong) Then Ymd = Tong
+            If Trim(Ymd) < Trim(Ibymd) Then Ymd = Ibymd
             
             Sql = " SELECT it_ibymd, it_teymd, ch_gubun, ch_startymd, ch_endymd, ch_yuhyung FROM it, ich "
             Sql = Sql & vbCrLf & " WHERE it_chart = ch_chart "
             Sql = Sql & vbCrLf & " AND it_ibymd = ch_ibymd "
             Sql = Sql & vbCrLf & " AND it_chart = '" & MySqlHelper.EscapeString(Chart) & "' "
-            Sql = Sql & vbCrLf & " AND it_ibymd = '" & MySqlHelper.EscapeString(Tong) & "' "
+            Sql = Sql & vbCrLf & " AND it_ibymd = '" & MySqlHelper.EscapeString(Ibymd) & "' "
             Sql = Sql & vbCrLf & " AND ch_startymd <= '" & MySqlHelper.EscapeString(Ymd) & "' "
             Sql = Sql & vbCrLf & " AND ch_jabo < '1' "
             ' Row 0 is the most recent coverage period starting on or before Ymd.
@@ -374,14 +374,14 @@ Partial Public Class frmAccountDetail
             AdoRs.Dispose()
             AdoRs = Nothing
 
-            Dim symd As String = Tong
+            Dim symd As String = Ibymd
             ' With this setting on, the range starts at the coverage period start instead of the
             ' admission date.
             If BaseListR.영수증기간.사용 Then
                 symd = sdateIbwon
             End If
 
-            Call injukDisplay(Chart, Yuhyung, Tong, symd, teymdIbwon, "1")
+            Call injukDisplay(Chart, Yuhyung, Ibymd, symd, teymdIbwon, "1")
         End If
     End Sub
 
@@ -453,16 +453,16 @@ Partial Public Class frmAccountDetail
 
     Private Sub listLoad()
         Dim Weibgu As String = If(optIb.Checked = True, "1", "2")
-        Dim tmpVar As String = Format(DateInput.Value, "yyyyMMdd")
+        Dim Ymd As String = Format(DateInput.Value, "yyyyMMdd")
         Dim tabIndex As Integer = stabList.SelectedTabIndex
 
         Select Case stabList.SelectedTabIndex
             ' Tabs 0 and 1 share one loader; only the inpatient list receives the tab index.
             Case 0, 1
                 If Trim(Weibgu) = "1" Then
-                    Call ibwonList(tmpVar, tabIndex)
+                    Call ibwonList(Ymd, tabIndex)
                 Else
-                    Call wereList(tmpVar)
+                    Call wereList(Ymd)
                 End If
             Case 2
                 Call BunriListLoad()

@@ -304,8 +304,7 @@ Partial Public Class frmAccountDetail
 
         ' Treatment lines are read from index 1; index 0 is skipped.
         For i = 1 To UBound(otrR)
-            ' The Long counter must be narrowed to Integer to index the array.
-            dcRecord = detailCodeRecordSetting(otrR(CInt(i)))
+            dcRecord = detailCodeRecordSetting(otrR(i))
             detailCodeInsert(dclR, dcRecord)
         Next
 

@@ -385,12 +385,9 @@ Partial Public Class frmAccountDetail
     End Function
 
     Private Sub btn매수확인_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn매수확인.Click
-        Dim nRecords As Integer
         If Trim(txtChart.Text) = "" Then Exit Sub
 
-        nRecords = printPagesCount()
-
-        Msg("출력매수 : " & nRecords, MessageBoxButtons.OK, 1, "")
+        Msg("출력매수 : " & printPagesCount(), MessageBoxButtons.OK, 1, "")
 
     End Sub
 

@@ -826,7 +826,7 @@ UPDATE {0} SET
     End Sub
     Private Sub deletedUpdate(ByVal jyR As jyRecord, ByVal jyTbl As String, ByVal jiTbl As String,
                             ByVal syTbl As String, ByVal chTbl As String, ByVal laTbl As String, ByVal ddTbl As String)
-        Dim strSql, Jas As String
+        Dim strSql, dcPickup As String
 
         On Error Resume Next
         If Trim(Weibgu) = "1" And UCase(WSREC.Setup204) = "Y" Then         '지원실 미전송은 자보만....
@@ -973,8 +973,8 @@ UPDATE {0} SET
 
         My_EXECUTE(myCon, strSql, WSREC.DBDir)
 
-        Jas = clsPA.jrDCPickupedSeek(tHanbang, dbName, jyR.jrAuto, jyR.Ymd)
-        If Jas <> "" Then clsPA.JrDCPickUpSave(jyR.jrAuto, Jas, "jr" & Strings.Left(jyR.Ymd, 6), dbName)
+        dcPickup = clsPA.jrDCPickupedSeek(tHanbang, dbName, jyR.jrAuto, jyR.Ymd)
+        If dcPickup <> "" Then clsPA.JrDCPickUpSave(jyR.jrAuto, dcPickup, "jr" & Strings.Left(jyR.Ymd, 6), dbName)
 
         On Error GoTo 0
 

@@ -16,12 +16,10 @@ Module modUBCare2DBarcode
 
     '// 6-1. 연속번호 구하기
     Function ubcareNumberSeek(serverTime As String) As String
-        Dim tmpData As String
         ' Result is "11", a zero-padded random number from 00001 to 99999, then characters 3 to 14
         ' of serverTime. For example, a draw of 42 and serverTime "XX123456789012" give
         ' "1100042123456789012", 19 characters. A shorter serverTime gives a shorter result.
-        tmpData = "11" + Format(Int(99999 * Rnd() + 1), "00000") + Mid(serverTime, 3, 12)
-        Return tmpData
+        Return "11" + Format(Int(99999 * Rnd() + 1), "00000") + Mid(serverTime, 3, 12)
     End Function
     '// 6-2. 2D 포맷에 사용되는 MX 구하기 (G-A-H-M)
     '// G(구분, 유형) : ubcareYuhyungSeek
